@@ -1,0 +1,54 @@
+Partial Class Form1
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents Panel_Main As Panel
+    Friend WithEvents Panel_Controls As Panel
+    Friend WithEvents PictureBox_Clean As PictureBox
+    Friend WithEvents PictureBox_Analyse As PictureBox
+    Friend WithEvents PictureBox_Settings As PictureBox
+    Friend WithEvents CLB_MenuItems As CheckedListBox
+    Friend WithEvents Panel_Start As Panel
+    Friend WithEvents Panel_Start_Right As Panel
+    Friend WithEvents Panel_Start_left As Panel
+    Friend WithEvents Panel_AC_Run As Panel
+    Friend WithEvents Panel_AC_Finished As Panel
+    Friend WithEvents Label_Running_Update As Label
+    Friend WithEvents ProgressBar1 As ProgressBar
+    Friend WithEvents Label_RunFinished As Label
+    Friend WithEvents ToolTip1 As ToolTip
+    Friend WithEvents ToolTip2 As ToolTip
+    Friend WithEvents LB_decryptor As ListBox
+    Friend WithEvents LB_FoundFiles_Selected As ListBox
+    Friend WithEvents LB_FoundRegistry_Selected As ListBox
+    Friend WithEvents CLB_NewMenuItems As CheckedListBox
+    Friend WithEvents CLB_MenuItems_Help As CheckedListBox
+    Friend WithEvents LB_FoundRegistry_NonSelected As ListBox
+    Friend WithEvents LB_FoundFiles_NonSelected As ListBox
+    Friend WithEvents TextBox_RunFinished As TextBox
+    Friend WithEvents PictureBox_topbanner_holder As PictureBox
+    Friend WithEvents CLB_for_cleaning As CheckedListBox
+    Friend WithEvents Label_Run_Current As Label
+    Friend WithEvents Label_Skip As Label
+    Friend WithEvents PictureBox_facebook As PictureBox
+    Friend WithEvents CLB_userown As CheckedListBox
+    Friend WithEvents Lbl_check_OnOff As Label
+    Friend WithEvents pb_btn1 As PictureBox
+    Friend WithEvents pb_btn2 As PictureBox
+    Friend WithEvents PictureBox_twitter As PictureBox
+    Friend WithEvents PictureBox_S2 As PictureBox
+    Friend WithEvents PictureBox_AW As PictureBox
+    Friend WithEvents PictureBox_S4 As PictureBox
+    Friend WithEvents PictureBox_S3 As PictureBox
+    Friend WithEvents Label_infoT As Label
+    Friend WithEvents Label_infoB As Label
+    Friend WithEvents Panel_Control_Links As Panel
+    Friend WithEvents WebBrowser1 As WebBrowser
+    Friend WithEvents ProgressBar_Loading As ProgressBar
+    Friend WithEvents CLB_FileLocation As CheckedListBox
+    Friend WithEvents Button3 As Button
+    Friend WithEvents Label_stop As Label
+    Public WithEvents BackgroundWorker1 As System.ComponentModel.BackgroundWorker
+    Friend WithEvents Label_selected As Label
+    Friend WithEvents Shutdown_CheckBox As CheckBox
+    Friend WithEvents LblLicence As Label
+End Class
