@@ -57,7 +57,7 @@ Partial Public Class Form1
         Next
     End Sub
 
-    Private Sub Timer_mycomputer_Tick(sender As Object, e As EventArgs)
+    Private Sub Timer_mycomputer_Tick(sender As Object, e As EventArgs) Handles Timer_mycomputer.Tick
         With Timer_mycomputer
             ' The timer stays off while drives are read and redrawn, so ticks cannot overlap. It
             ' starts again only if BGW_myc_stoprun is False.

@@ -9,7 +9,7 @@ Module Module7
 
         Try
 
-            If My.Computer.Registry.GetValue(acdb_registry_path, "date Pro", Nothing) <> Nothing Then
+            If My.Computer.Registry.GetValue(acdb_registry_path, "Date Pro", Nothing) <> Nothing Then
 
                 Dim temp_licence As String = My.Computer.Registry.GetValue(acdb_registry_path, "Licence", Nothing)
                 Dim check_expire As Boolean = My.Computer.Registry.GetValue(acdb_registry_path, "Check fug", False)
@@ -28,7 +28,7 @@ Module Module7
                 's start with a pro version licence we have just entered
                 ac3_pro_version = 1 'pro (waiting activation)
                 Try
-                    calc_date = CDate(My.Computer.Registry.GetValue(acdb_registry_path, "date Pro", Nothing))
+                    calc_date = CDate(My.Computer.Registry.GetValue(acdb_registry_path, "Date Pro", Nothing))
                     temp_date = calc_date.AddDays(-1)
                 Catch ex As Exception
                     Exit Sub

@@ -1,0 +1,3 @@
+Public Class Form3 ' filled by issue 8
+    Inherits System.Windows.Forms.Form
+End Class
