@@ -126,7 +126,8 @@ Partial Public Class Form1
 
         'Do not leave until background worker has stopped 
         Do Until BGW_Running = False
-
+            ' RunWorkerCompleted saves the stopped search and clears the flag on this thread.
+            Application.DoEvents()
         Loop
 
         ' Read from the "\loaded" subkey with "False" as the default. The value is compared as a

@@ -1748,6 +1748,8 @@ crpnotonwinxp:
     Public acdb_restorePoint_scriptfile As String = acappdatapath & "\ac3 RestorePoint.vbs"
     '
     Public acdb_registry_path As String = "HKEY_CURRENT_USER\Software\LannoVan\Atomic Cleaner"
+    ' Only its length matters: run_decrytor shifts each character of the database by 50 plus it.
+    Public Const acdb_key As String = "ac3"
     Public acdb_graphics_settings_label_backcolor As Color = Color.WhiteSmoke
     ''' <summary>
     ''' An alpha of 100 makes the normal text colour semi-transparent; build_graphic_bmps draws the

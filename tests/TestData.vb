@@ -3,16 +3,58 @@ Imports System.IO
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 ''' <summary>
-''' Gives each test its own data folder and a fresh Form1 default instance.
+''' Gives each test its own data folder, database and Form1 default instance.
 ''' </summary>
 Public Module TestData
     Public Function NewDataFolder() As Form1
-        acappdatapath = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
+        acappdatapath = Path.Combine(Path.GetTempPath(), UCase(Path.GetRandomFileName()))
         rebuild_file_paths()
         Directory.CreateDirectory(acdb_SaveLogLocation)
+        WriteDatabase()
         Atomic_Cleaner_2.My.MyProject.Forms.Form1 = Nothing
         Return Atomic_Cleaner_2.My.MyProject.Forms.Form1
     End Function
+
+    Public Function NewFolder() As String
+        Dim folder = Path.Combine(acappdatapath, UCase(Path.GetRandomFileName()))
+        Directory.CreateDirectory(folder)
+        Return folder
+    End Function
+
+    ''' <summary>Writes ACDB.cdb: "AppName=" lines as they are, the others encoded for run_decrytor.</summary>
+    Public Sub WriteDatabase(ParamArray lines() As String)
+        Dim text As New Text.StringBuilder
+        For Each line In lines
+            If Not line.StartsWith("AppName=") Then
+                Dim coded = ""
+                For Each c As Char In line
+                    Dim n = AscW(c) + 50 + Len(acdb_key)
+                    coded &= If(n <= 126 And n <> AscW("["), ChrW(n), "[" & c & "]")
+                Next
+                line = coded & "#"
+            End If
+            text.AppendLine(line)
+        Next
+        File.WriteAllText(acdb_database, text.ToString)
+    End Sub
+
+    ''' <summary>
+    ''' A definition whose program is found when folder, under the temporary folder, exists; it
+    ''' takes *.tmp there. The program upper-cases FPath1, so test folders have upper-case names.
+    ''' </summary>
+    Public Function FolderArea(name As String, folder As String, ParamArray extra() As String) As String()
+        Return {"AppName=" & name, "C-ForR=F", "GetFromReg=N", "FBuiltIn=Temp", "FPath1=" & folder.Substring(Path.GetTempPath().Length), "FileName=*.tmp", "IncSub=N"}.Concat(extra).ToArray()
+    End Function
+
+    ''' <summary>Starts BackgroundWorker1 as the Programs page does and pumps messages until it ends.</summary>
+    Public Sub RunBackgroundCheck(f As Form1, resumeSearch As Boolean)
+        BGW_resumesearch = resumeSearch
+        f.BackgroundWorker1.RunWorkerAsync(f)
+        Dim until = Now.AddSeconds(60)
+        Do While (f.BackgroundWorker1.IsBusy Or BGW_Running) And Now < until
+            Application.DoEvents()
+        Loop
+    End Sub
 
     ''' <summary>Runs a Private member of Form1 as the program's own handlers do.</summary>
     Public Function CallPrivate(target As Object, name As String, ParamArray args() As Object) As Object
