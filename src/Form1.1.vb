@@ -30,13 +30,170 @@ Partial Public Class Form1
         End Try
     End Function
 
-    Public Sub analyse() ' filled by issue 4
+    ''' <summary>
+    ''' Analyse, or Clean with CA_TrueIsClean: each area of CLB_for_cleaning in turn, its
+    ''' definitions decoded and handed to clean_analyse_selector, "USER OWN ITEMS>" to userownitems.
+    ''' Only ticked areas are cleaned; the others are counted as unselected.
+    ''' </summary>
+    Public Sub analyse()
+        Dim i As Integer
+        Dim n As Integer = CLB_for_cleaning.Items.Count
+        Dim blocks = read_definitions()
+        stop_search = False
+        skip_search = False
+        ReDim checked_paths(0)
+        ReDim counter_files_selected_count(n), counter_files_NON_selected_count(n), counter_files_selected_size(n), counter_files_NON_selected_size(n), counter_registry_selected_count(n), counter_registry_NON_selected_count(n)
+        ReDim run_finished_infomsg(7)
+        ' The logs are appended to, so each run starts them afresh.
+        For Each logfile As String In {acdb_FilesSelected, acdb_FilesNonSelected, acdb_RegSelected, acdb_RegNonSelected, acdb_scriptfile, acdb_scriptfile_log}
+            If My.Computer.FileSystem.FileExists(logfile) Then My.Computer.FileSystem.DeleteFile(logfile)
+        Next
+        For i = 0 To n - 1
+            If stop_search Then Exit For
+            counter_selected_number = i
+            counter_seleceted_for_clean = CLB_for_cleaning.GetItemChecked(i)
+            my_vault_areaname = CLB_for_cleaning.Items(i)
+            Label_Run_Current.Text = CLB_for_cleaning.Items(i)
+            ProgressBar1.Value = i * 100 / n
+            Application.DoEvents()
+            Try
+                If CLB_for_cleaning.Items(i) = "USER OWN ITEMS>" Then
+                    userownitems()
+                Else
+                    For Each block In blocks
+                        If block(0) = "AppName=" & CLB_for_cleaning.Items(i) And Not stop_search Then
+                            LB_decryptor.Items.Clear()
+                            LB_decryptor.Items.AddRange(block.ToArray())
+                            run_decrytor(acdb_key)
+                            ' A script is written, and run by Clean, only for a ticked area.
+                            If DecrytorRunOK And (counter_seleceted_for_clean Or Not LB_decryptor.Items.Contains("runscript=Y")) Then clean_analyse_selector()
+                        End If
+                    Next
+                End If
+            Catch ex As Exception
+                write_error("analyse", CLB_for_cleaning.Items(i), "", ex.Message)
+            End Try
+        Next
+        ProgressBar1.Value = 100
+        If CA_TrueIsClean And My.Computer.FileSystem.FileExists(acdb_scriptfile) Then
+            Try
+                Dim p As New ProcessStartInfo("cmd", "/c """"" & acdb_scriptfile & """ > """ & acdb_scriptfile_log & """""")
+                p.WindowStyle = ProcessWindowStyle.Hidden
+                Process.Start(p).WaitForExit()
+            Catch ex As Exception
+                write_error("analyse", acdb_scriptfile, "Unable to run the script", ex.Message)
+            End Try
+        End If
     End Sub
 
-    Public Sub build_results_page() ' filled by issue 4
+    ''' <summary>
+    ''' The values of C-RegPath: the one named by C_RegKey, or every one with C-AllRegKey=Y. They
+    ''' are counted and logged as get_files counts files, and deleted on Clean of a ticked area.
+    ''' </summary>
+    Private Sub get_registry_data()
+        Dim i As Integer
+        Dim x As Integer
+        Dim line As String
+        Dim regpath As String = ""
+        Dim regvalue As String = ""
+        my_search_reg_all_data = False
+        For i = 0 To LB_decryptor.Items.Count - 1
+            line = LB_decryptor.Items(i)
+            Select Case UCase(Mid(line, 1, InStr(line, "=")))
+                Case "C-REGPATH=" : regpath = Mid(line, InStr(line, "=") + 1)
+                Case "C_REGKEY=" : regvalue = Mid(line, InStr(line, "=") + 1)
+                Case "C-ALLREGKEY=" : my_search_reg_all_data = UCase(Mid(line, InStr(line, "=") + 1)) = "Y"
+            End Select
+        Next
+        Dim key As Microsoft.Win32.RegistryKey = open_registry_key(regpath, CA_TrueIsClean And counter_seleceted_for_clean)
+        If key Is Nothing Then Exit Sub
+        For Each valuename As String In key.GetValueNames()
+            If my_search_reg_all_data Or UCase(valuename) = UCase(regvalue) Then
+                x = FreeFile()
+                If counter_seleceted_for_clean Then
+                    counter_registry_selected_count(counter_selected_number) += 1
+                    FileOpen(x, acdb_RegSelected, OpenMode.Append, OpenAccess.Write)
+                    PrintLine(x, regpath & "\" & valuename)
+                    FileClose(x)
+                    If CA_TrueIsClean Then
+                        Label_Running_Update.Text = "Cleaning " & regpath & "\" & valuename & vbNewLine & Label_Running_Update.Text
+                        Label_Running_Update.Refresh()
+                        Try
+                            key.DeleteValue(valuename)
+                        Catch ex As Exception
+                        End Try
+                    End If
+                Else
+                    counter_registry_NON_selected_count(counter_selected_number) += 1
+                    FileOpen(x, acdb_RegNonSelected, OpenMode.Append, OpenAccess.Write)
+                    PrintLine(x, regpath & "\" & valuename)
+                    FileClose(x)
+                End If
+                Application.DoEvents()
+                If skip_search Or stop_search Then Exit For
+            End If
+        Next
+        key.Close()
+        skip_search = False
     End Sub
 
-    Private Sub get_registry_data() ' filled by issue 4
+    ''' <summary>
+    ''' The results page: the summary in Label_RunFinished and the items found in
+    ''' TextBox_RunFinished, which pb_btn2 switches between. It also keeps the run's messages,
+    ''' "Last Scan" or "Last Clean", and the log when "SaveLog" is checked.
+    ''' </summary>
+    Public Sub build_results_page()
+        Dim i As Integer
+        Dim action As String = IIf(CA_TrueIsClean, "Removed", "Found")
+        Dim areas As String = ""
+        Dim items As String = ""
+        Dim files As Double = 0
+        Dim size As Double = 0
+        Dim values As Double = 0
+        Dim area_count As Integer = 0
+        For i = 0 To CLB_for_cleaning.Items.Count - 1
+            If CLB_for_cleaning.GetItemChecked(i) Then area_count += 1
+            files += counter_files_selected_count(i)
+            size += counter_files_selected_size(i)
+            values += counter_registry_selected_count(i)
+            If counter_files_selected_count(i) + counter_registry_selected_count(i) > 0 Then
+                areas &= CLB_for_cleaning.Items(i) & "  " & counter_files_selected_count(i) & " Files (" & Format(counter_files_selected_size(i) / 1024, "#,##0.00") & " KB), " & counter_registry_selected_count(i) & " Registry Values " & action & vbNewLine
+            End If
+            If counter_files_NON_selected_count(i) + counter_registry_NON_selected_count(i) > 0 Then
+                areas &= CLB_for_cleaning.Items(i) & "  " & counter_files_NON_selected_count(i) & " Files (" & Format(counter_files_NON_selected_size(i) / 1024, "#,##0.00") & " KB), " & counter_registry_NON_selected_count(i) & " Registry Values Found In An Unselected Area" & vbNewLine
+            End If
+        Next
+        run_finished_infomsg(0) = IIf(CA_TrueIsClean, "Clean", "Analyse") & IIf(stop_search, " Stopped", " Finished") & ": " & area_count & " Areas, " & files & " Files, " & Format(size / 1024, "#,##0.00") & " KB, " & values & " Registry Values " & action & "."
+        For Each logfile As String In {acdb_FilesSelected, acdb_RegSelected, acdb_FilesNonSelected, acdb_RegNonSelected}
+            If My.Computer.FileSystem.FileExists(logfile) Then items &= IIf(logfile = acdb_FilesNonSelected Or logfile = acdb_RegNonSelected, "Found In Unselected Areas:", action & ":") & vbNewLine & My.Computer.FileSystem.ReadAllText(logfile) & vbNewLine
+        Next
+        Label_RunFinished.Text = run_finished_infomsg(0) & vbNewLine & vbNewLine & areas
+        TextBox_RunFinished.Text = items
+        My.Computer.Registry.SetValue(acdb_registry_path, IIf(CA_TrueIsClean, "Last Clean", "Last Scan"), Now.ToString)
+        If My.Computer.Registry.GetValue(acdb_registry_path, "SaveLog", "") = "Checked" Then
+            My.Computer.FileSystem.WriteAllText(acdb_SaveLogLocation & "ac3 scan log " & Format(Now, "yyyy-MM-dd HH-mm-ss") & ".txt", Label_RunFinished.Text & vbNewLine & items, False)
+        End If
+        Panel_AC_Run.Visible = False
+        Label_RunFinished.Visible = True
+        TextBox_RunFinished.Visible = False
+        Lbl_check_OnOff.Text = "Showing Summary"
+        pb_btn1.BackgroundImage = My.Resources.okay
+        pb_btn2.BackgroundImage = My.Resources.nextnormal
+        Panel_AC_Finished.Visible = True
+    End Sub
+
+    Private Sub pb_btn2_Click(sender As Object, e As EventArgs) Handles pb_btn2.Click
+        TextBox_RunFinished.Visible = Label_RunFinished.Visible
+        Label_RunFinished.Visible = Not TextBox_RunFinished.Visible
+        Lbl_check_OnOff.Text = IIf(TextBox_RunFinished.Visible, "Showing Items Found", "Showing Summary")
+    End Sub
+
+    Private Sub Label_Skip_Click(sender As Object, e As EventArgs) Handles Label_Skip.Click
+        skip_search = True
+    End Sub
+
+    Private Sub Label_stop_Click(sender As Object, e As EventArgs) Handles Label_stop.Click
+        stop_search = True
     End Sub
 
     ''' <summary>

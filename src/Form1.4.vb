@@ -11,6 +11,12 @@ Partial Public Class Form1
     Private Sub pb_btn1_MouseMove(sender As Object, e As MouseEventArgs) Handles pb_btn1.MouseMove
         pb_btn1.BackgroundImage = My.Resources.okayhover
     End Sub
+    Private Sub pb_btn2_MouseLeave(sender As Object, e As EventArgs) Handles pb_btn2.MouseLeave
+        pb_btn2.BackgroundImage = My.Resources.nextnormal
+    End Sub
+    Private Sub pb_btn2_MouseMove(sender As Object, e As MouseEventArgs) Handles pb_btn2.MouseMove
+        pb_btn2.BackgroundImage = My.Resources.nexthover
+    End Sub
 #End Region
 
 End Class

@@ -22,17 +22,17 @@ Partial Public Class Form1
         End If
         For i = 0 To LB_decryptor.Items.Count - 1
             If UCase(Mid(LB_decryptor.Items(i), 1, Len("skip="))) = UCase("skip=") Then
-                If UCase(Mid(LB_decryptor.Items(i), 1, Len("FILE|"))) = UCase("FILE|") Then
+                If UCase(Mid(LB_decryptor.Items(i), Len("skip=") + 1, Len("FILE|"))) = UCase("FILE|") Then
                     ' The list grows by one and the new entry goes in slot t; slot 0 stays empty
                     ' from the (0) declaration.
                     t = my_excludes.Count
                     ReDim Preserve my_excludes(t)
-                    my_excludes(t) = Mid(LB_decryptor.Items(i), InStr(UCase(LB_decryptor.Items(i)), UCase("FILE|"), CompareMethod.Text) + 1)
+                    my_excludes(t) = Mid(LB_decryptor.Items(i), InStr(UCase(LB_decryptor.Items(i)), UCase("FILE|"), CompareMethod.Text) + Len("FILE|"))
                 End If
-                If UCase(Mid(LB_decryptor.Items(i), 1, Len("PATH|"))) = UCase("PATH|") Then
+                If UCase(Mid(LB_decryptor.Items(i), Len("skip=") + 1, Len("PATH|"))) = UCase("PATH|") Then
                     t = my_path_excludes.Count
                     ReDim Preserve my_path_excludes(t)
-                    my_path_excludes(t) = Mid(LB_decryptor.Items(i), InStr(UCase(LB_decryptor.Items(i)), UCase("PATH|"), CompareMethod.Text) + 1)
+                    my_path_excludes(t) = Mid(LB_decryptor.Items(i), InStr(UCase(LB_decryptor.Items(i)), UCase("PATH|"), CompareMethod.Text) + Len("PATH|"))
                 End If
             End If
         Next

@@ -49,8 +49,8 @@ Public Class Form5
                 t = Mid(t, InStr(t, ">") + 1)
 
                 'GET F & N 
-                f = Mid(t, 1, InStr(t, ">") - 1)
-                t = Mid(t, InStr(t, ">") + 1)
+                f = Trim(Mid(t, 1, InStr(t, ">") - 1))
+                t = Trim(Mid(t, InStr(t, ">") + 1))
                 n = My.Computer.FileSystem.GetName(f)
                 Dim file As String = My.Computer.FileSystem.GetName(t)
 
@@ -90,8 +90,8 @@ Public Class Form5
                 t = Mid(t, InStr(t, ">") + 1)
 
                 'GET F & N 
-                f = Mid(t, 1, InStr(t, ">") - 1)
-                t = Mid(t, InStr(t, ">") + 1)
+                f = Trim(Mid(t, 1, InStr(t, ">") - 1))
+                t = Trim(Mid(t, InStr(t, ">") + 1))
                 n = My.Computer.FileSystem.GetName(f)
                 Dim file As String = My.Computer.FileSystem.GetName(t)
 
@@ -139,8 +139,8 @@ Public Class Form5
                 t = Mid(t, InStr(t, ">") + 1)
 
                 'GET F & N 
-                f = Mid(t, 1, InStr(t, ">") - 1)
-                t = Mid(t, InStr(t, ">") + 1)
+                f = Trim(Mid(t, 1, InStr(t, ">") - 1))
+                t = Trim(Mid(t, InStr(t, ">") + 1))
                 n = My.Computer.FileSystem.GetName(f)
                 Dim file As String = My.Computer.FileSystem.GetName(t)
 
@@ -309,8 +309,8 @@ Public Class Form5
             t = Mid(t, InStr(t, ">") + 1)
 
             'GET F & N
-            f = Mid(t, 1, InStr(t, ">") - 1)
-            t = Mid(t, InStr(t, ">") + 1)
+            f = Trim(Mid(t, 1, InStr(t, ">") - 1))
+            t = Trim(Mid(t, InStr(t, ">") + 1))
             n = My.Computer.FileSystem.GetName(f)
             Dim file As String = My.Computer.FileSystem.GetName(t)
 
@@ -401,8 +401,8 @@ Public Class Form5
                     t = Mid(t, InStr(t, ">") + 1)
 
                     'GET F & N 
-                    f = Mid(t, 1, InStr(t, ">") - 1)
-                    t = Mid(t, InStr(t, ">") + 1)
+                    f = Trim(Mid(t, 1, InStr(t, ">") - 1))
+                    t = Trim(Mid(t, InStr(t, ">") + 1))
                     n = My.Computer.FileSystem.GetName(f)
                     Dim file As String = My.Computer.FileSystem.GetName(t)
 
@@ -456,8 +456,8 @@ Public Class Form5
                     t = Mid(t, InStr(t, ">") + 1)
 
                     'GET F & N
-                    f = Mid(t, 1, InStr(t, ">") - 1)
-                    t = Mid(t, InStr(t, ">") + 1)
+                    f = Trim(Mid(t, 1, InStr(t, ">") - 1))
+                    t = Trim(Mid(t, InStr(t, ">") + 1))
                     n = My.Computer.FileSystem.GetName(f)
                     Dim file As String = My.Computer.FileSystem.GetName(t)
 
