@@ -188,6 +188,14 @@ Partial Public Class Form1
         Lbl_check_OnOff.Text = IIf(TextBox_RunFinished.Visible, "Showing Items Found", "Showing Summary")
     End Sub
 
+    ''' <summary>
+    ''' "... Click To View" opens the messages page as Settings > Messages does.
+    ''' </summary>
+    Private Sub Label_infoB_Click(sender As Object, e As EventArgs) Handles Label_infoB.Click
+        If PictureBox_Settings.Tag = "settings" Then PictureBox_Settings_MouseDown(PictureBox_Settings, Nothing)
+        build_info_pages()
+    End Sub
+
     Private Sub Label_Skip_Click(sender As Object, e As EventArgs) Handles Label_Skip.Click
         skip_search = True
     End Sub

@@ -1637,6 +1637,7 @@ Module Module1
                     Loop
                     FileClose(outfile)
                     FileClose(infile)
+                    My.Computer.FileSystem.DeleteFile(BGW_tempfile)
                 End If
             End If
         Catch ex As Exception

@@ -341,7 +341,7 @@ Module Module4
             Next
         Else
             For Each ctrl In sender.parent.controls
-                If ctrl.name = "txt2" Then
+                If ctrl.name = "txt1" Then
                     If ctrl.text = "" Then
                         new_item_added = False
                         black_hole = True
@@ -983,8 +983,8 @@ Module Module4
                                     temp_item = box1.Items(idx)
                                     ' Splits at the last backslash as clb_checkchange does:
                                     ' "C:\Temp\*.log" gives search1 "C:\Temp>" and search2
-                                    ' "*.log>". A stored entry of either type is removed when it
-                                    ' contains both pieces, compared without case.
+                                    ' "*.log>". The row removes one stored entry of either type
+                                    ' that ends in exactly both pieces, compared without case.
                                     For j = Len(temp_item) To 2 Step -1
                                         If Mid(temp_item, j, 1) = "\" Then
                                             search1 = Mid(temp_item, 1, j - 1) & ">"
@@ -992,13 +992,12 @@ Module Module4
 
                                             For i As Integer = Form1.CLB_userown.Items.Count - 1 To 0 Step -1
                                                 temp_item = Form1.CLB_userown.Items(i)
-                                                If InStr(temp_item, search1, CompareMethod.Text) Then
-                                                    If InStr(temp_item, search2, CompareMethod.Text) Then
-                                                        Form1.CLB_userown.Items.RemoveAt(i)
-                                                        box1.Items.RemoveAt(idx)
-                                                    End If
+                                                If UCase(temp_item).EndsWith(UCase(">" & search1 & search2)) Then
+                                                    Form1.CLB_userown.Items.RemoveAt(i)
+                                                    Exit For
                                                 End If
                                             Next
+                                            box1.Items.RemoveAt(idx)
                                             Exit For
                                         End If
                                     Next

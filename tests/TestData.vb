@@ -65,3 +65,17 @@ Public Module TestData
         CallPrivate(f, "Form1_FormClosing", f, New FormClosingEventArgs(CloseReason.UserClosing, False))
     End Sub
 End Module
+
+Public Module MessageBoxes
+    ''' <summary>Answers the next message box the program shows, as a user would.</summary>
+    Public Sub AnswerMessageBox(answer As DialogResult)
+        Dim t As New Timer With {.Interval = 200}
+        AddHandler t.Tick, Sub()
+                               For Each box In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal).ToList()
+                                   box.DialogResult = answer
+                                   t.Stop()
+                               Next
+                           End Sub
+        t.Start()
+    End Sub
+End Module

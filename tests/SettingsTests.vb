@@ -1,0 +1,83 @@
+Imports System.IO
+
+Public Class SettingsTests
+    ''' <summary>The panel that the User Own Items page's ADD and REMOVE buttons read.</summary>
+    Private Function UserOwnPanel(ParamArray parts() As Control) As Panel
+        Dim p As New Panel
+        For Each part In parts
+            p.Controls.Add(part)
+        Next
+        Return p
+    End Function
+
+    Private Sub CallModule4(name As String, sender As Control)
+        GetType(Form1).Assembly.GetType("Atomic_Cleaner_2.Module4").GetMethod(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).Invoke(Nothing, {sender, Nothing})
+    End Sub
+
+    <Fact>
+    Public Sub AddedUserOwnFileItemIsKeptAcrossARestart()
+        Dim f = NewDataFolder()
+        Dim add As New Button With {.Name = "btn1", .Tag = "File"}
+        UserOwnPanel(New TextBox With {.Name = "txt1", .Text = "/tmp/logs"}, New TextBox With {.Name = "txt2", .Text = "*.log"}, New Label With {.Name = "lbl1"}, New Label With {.Name = "lbl2"}, add)
+        CallModule4("btn1_add_mousedown", add)
+        SaveOnClose(f)
+        Assert.Contains("DATA>File>/tmp/logs>*.log>1", File.ReadAllLines(acdb_userown))
+
+        Atomic_Cleaner_2.My.MyProject.Forms.Form1 = Nothing
+        load_menu_lists()
+        Assert.Equal({"DATA>File>/tmp/logs>*.log>"}, Atomic_Cleaner_2.My.MyProject.Forms.Form1.CLB_userown.Items.Cast(Of String)())
+    End Sub
+
+    <Fact>
+    Public Sub RemovingOneOfTwoItemsInTheSameFolderRemovesThatOne()
+        Dim f = NewDataFolder()
+        f.CLB_userown.Items.AddRange({"DATA>File>/tmp/x>ab.log>", "DATA>File>/tmp/x>b.log>"})
+        Dim rows As New CheckedListBox With {.Name = "CLB_RemoveItem"}
+        rows.Items.AddRange({"/tmp/x\ab.log", "/tmp/x\b.log"})
+        rows.SetItemChecked(1, True)
+        Dim remove As New Button
+        UserOwnPanel(rows, remove)
+        AnswerMessageBox(DialogResult.Yes)
+        CallModule4("btn1_remove_mousedown", remove)
+        Assert.Equal({"DATA>File>/tmp/x>ab.log>"}, f.CLB_userown.Items.Cast(Of String)())
+        Assert.Equal({"/tmp/x\ab.log"}, rows.Items.Cast(Of String)())
+    End Sub
+
+    <Fact>
+    Public Sub HelpWindowShowsThePageOfItsTag()
+        BuildHelpScreenOrder()
+        Dim help As New Form2 With {.Tag = 11}
+        help.Show()
+        Assert.Equal(Atomic_Cleaner_2.My.Resources.Help_Agreement, help.Controls.OfType(Of TextBox).Single().Text)
+        help.Close()
+    End Sub
+
+    <Fact>
+    Public Sub WaitingMessageOnceSavedIsNotShownAgain()
+        NewDataFolder()
+        File.WriteAllText(BGW_tempfile, "3>Found Something" & vbCrLf)
+        save_BGW_tempfile()
+        Assert.False(File.Exists(BGW_tempfile))
+        Assert.StartsWith("3>Found Something<", File.ReadAllText(acdb_infomessages))
+    End Sub
+
+    <Fact>
+    Public Sub ReinstallGivesTheCodeBoxAndAnInventedCodeIsRefused()
+        Dim f = NewDataFolder()
+        My.Computer.Registry.SetValue(acdb_registry_path, "Licence", "")
+        My.Computer.Registry.SetValue(acdb_registry_path, "Date Pro", "")
+        build_font()
+        build_licence_page()
+        ClickLicenceEntry(f, "Reinstall atomiccleaner3 PRO Licence.>")
+        Assert.Equal(1, ac3_pro_version)
+        f.Panel_Start_Right.Controls("TBLicence").Text = "ABCD-1234-EFGH"
+        ClickLicenceEntry(f, "COMPLETE UPGRADE.>")
+        check_if_pro_version()
+        Assert.Equal(1, ac3_pro_version)
+    End Sub
+
+    Private Sub ClickLicenceEntry(f As Form1, name As String)
+        Dim entry = f.Panel_Start_Right.Controls(name)
+        GetType(Form1).Assembly.GetType("Atomic_Cleaner_2.Module7").GetMethod("licence_panel_control_mousedown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).Invoke(Nothing, {entry, New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0)})
+    End Sub
+End Class
