@@ -77,7 +77,7 @@ Partial Public Class Form1
             For F As Integer = 0 To BGW_myc_drives.Count - 1
                 ' Drives are compared by position, so a different name at the same index counts as
                 ' a change.
-                If BGW_myc_drives(F).Name = BGW_myc_drives_previous(F).Name Then
+                If BGW_myc_drives_previous(F) IsNot Nothing AndAlso BGW_myc_drives(F).Name = BGW_myc_drives_previous(F).Name Then
                     ' A drive that throws when queried, such as one that is not ready, is treated
                     ' as unchanged, and the loop moves on to the next drive.
                     Try
