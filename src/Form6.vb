@@ -762,7 +762,7 @@ Public Class Form6
         pnl5_pnl2_ListBox2.Items.Clear()
         pnl5_pnl2_Button2.Enabled = False
         folderitems = My.Computer.FileSystem.GetFiles(treetemp)
-        For ctr = 0 To folderitems.Count
+        For ctr = 0 To folderitems.Count - 1
             Try
                 shortname = My.Computer.FileSystem.GetName(folderitems(ctr))
                 If shortname = "zerofile.txt" Then
@@ -868,7 +868,7 @@ Public Class Form6
         End If
         Try
 
-            For ctr = 0 To filenames.Count
+            For ctr = 0 To filenames.Count - 1
                 Application.DoEvents()
                 If filenames(ctr) <> "" Then
                     ch = My.Computer.FileSystem.GetName(filenames(ctr))
@@ -895,7 +895,7 @@ Public Class Form6
                     If fc = 0 Then
                         Try
                             fc = 0
-                            For ctr2 = ctr To filenames.Count
+                            For ctr2 = ctr To filenames.Count - 1
                                 Application.DoEvents()
                                 If filenames(ctr2) <> "" Then
                                     fn = My.Computer.FileSystem.GetName(filenames(ctr2))
@@ -920,7 +920,6 @@ Public Class Form6
                     ' Percentage of entries examined. For example, entry 50 of 200 gives 25.
                     pnl5_pnl1_ProgressBar1.Value = (ctr / (filenames.Count) * 100)
                 Catch ex As Exception
-                    Stop
                 End Try
             Next
         Catch ex As Exception
@@ -1386,8 +1385,8 @@ Public Class Form6
                                 If sfiles.Count = 0 Then
                                     currentemptyfolders += 1
                                     BackgroundWorker1.ReportProgress(-5)
-                                    ' Item 0 is "Find Empty Folders".
-                                    If pnl2_CheckedListBox2.GetItemChecked(0) Then
+                                    ' chk_zerofolders holds "Find Empty Folders" as chosen when the search started.
+                                    If chk_zerofolders Then
                                         If My.Computer.FileSystem.FileExists(treetemp & "\zerofolder.txt") Then
                                             file_id = FreeFile()
                                             FileOpen(file_id, treetemp & "\zerofolder.txt", OpenMode.Append, OpenAccess.Write)

@@ -69,6 +69,7 @@ Module Module1
         BGW_tempfile = acappdatapath & "\BGW.tmp"
         BGW_savedatafile = acappdatapath & "\BGWdatafile.dat"
         my_vault = acappdatapath & "\vault"
+        my_vault_datafile = my_vault & "\vaultdata.txt"
         acdb_cleanerDB = acappdatapath & "\ACDB.clr"
         acdb_tempfile = acappdatapath & "\ACDB.tmp"
         acdb_database = acappdatapath & "\ACDB.cdb"

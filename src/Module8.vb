@@ -723,8 +723,13 @@ Module Module8
     Private Sub btn_mousedown(sender As Object, e As EventArgs)
         Dim shifting As Double = 8
         Dim my_cntr As Integer
-        ' The Tag of whichever row part was clicked replaces the current level.
-        current_level_name = sender.tag
+        ' The Tag of whichever row part was clicked replaces the current level. The row's panel
+        ' keeps no Tag of its own (hover reads it as 0), so its label's is taken.
+        If TypeOf sender Is Panel Then
+            current_level_name = sender.Controls("lblL").Tag
+        Else
+            current_level_name = sender.tag
+        End If
 
         ' Only tool lines contain "|"; anything else is a folder or back entry and rebuilds the
         ' menu.

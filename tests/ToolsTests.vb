@@ -1,0 +1,50 @@
+Imports System.IO
+
+''' <summary>The Pro tools run behind the licence check: each test sets the PRO state itself.</summary>
+Public Class ToolsTests
+    <Fact>
+    Public Sub ToolsMenuListsTheFourToolsAndAFolder()
+        Dim f = NewDataFolder()
+        ac3_pro_version = 2
+        build_font()
+        build_ac3_tools_menu()
+        Dim rows = f.Panel_Start_Right.Controls.OfType(Of Panel)().Select(Function(p) p.Controls("lblL").Text).ToList()
+        Assert.Equal({"System>", "Vault", "Searcher", "Mapper"}, rows)
+        ' A click on the folder row's panel goes into the folder.
+        GetType(Form1).Assembly.GetType("Atomic_Cleaner_2.Module8").GetMethod("btn_mousedown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).Invoke(Nothing, {f.Panel_Start_Right.Controls.OfType(Of Panel)().First(), EventArgs.Empty})
+        Assert.Equal({"Level <System>", "Hibernation"}, f.Panel_Start_Right.Controls.OfType(Of Panel)().Select(Function(p) p.Controls("lblL").Text))
+    End Sub
+
+    <Fact>
+    Public Sub FileMovedIntoTheVaultByACleanIsRestored()
+        Dim f = NewDataFolder()
+        ac3_pro_version = 2
+        Dim folder = NewFolder()
+        Dim file = Path.Combine(folder, "a.tmp")
+        IO.File.WriteAllText(file, "x")
+        WriteDatabase(FolderArea("APPS>ONE>CACHE>", folder))
+        f.CLB_for_cleaning.Items.Add("APPS>ONE>CACHE>", True)
+        My.Computer.Registry.SetValue(acdb_registry_path, "Deleted Items Will Be Moved To A Vault. Only Available In PRO Version ", "Checked")
+        f.run_clean()
+        Assert.False(IO.File.Exists(file))
+        Dim vault As New Form5
+        vault.Show()
+        vault.CheckedListBox1.SetItemChecked(0, True)
+        CallPrivate(vault, "Button3_Click", vault.Button3, EventArgs.Empty)
+        vault.Close()
+        Assert.True(IO.File.Exists(file))
+    End Sub
+
+    <Fact>
+    Public Sub MapperListsSubfoldersLargestFirst()
+        NewDataFolder()
+        Dim folder = NewFolder()
+        Directory.CreateDirectory(Path.Combine(folder, "small"))
+        Directory.CreateDirectory(Path.Combine(folder, "big", "inner"))
+        IO.File.WriteAllBytes(Path.Combine(folder, "small", "a"), New Byte(1048575) {})
+        IO.File.WriteAllBytes(Path.Combine(folder, "big", "inner", "b"), New Byte(3145727) {})
+        Dim mapper As New acmapper_Form1
+        mapper.map_folder(folder)
+        Assert.Equal({"3.00 MB   " & Path.Combine(folder, "big"), "1.00 MB   " & Path.Combine(folder, "small")}, mapper.ListBox1.Items.Cast(Of String)())
+    End Sub
+End Class
