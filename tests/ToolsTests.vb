@@ -36,6 +36,30 @@ Public Class ToolsTests
     End Sub
 
     <Fact>
+    Public Sub SearcherFindsAnEmptyFolderAndAZeroLengthFile()
+        NewDataFolder()
+        Dim folder = NewFolder()
+        Directory.CreateDirectory(Path.Combine(folder, "empty"))
+        IO.File.WriteAllText(Path.Combine(folder, "zero.txt"), "")
+        IO.File.WriteAllText(Path.Combine(folder, "full.txt"), "x")
+        Dim searcher As New Form6
+        searcher.Show()
+        searcher.pnl1_ListBox2.Items.Add(folder)
+        searcher.pnl2_CheckedListBox2.SetItemChecked(0, True)
+        searcher.pnl2_CheckedListBox2.SetItemChecked(1, True)
+        CallPrivate(searcher, "pnl3_Button3_Click", searcher, EventArgs.Empty)
+        Dim until = Now.AddSeconds(60)
+        Do While searcher.BackgroundWorker1.IsBusy And Now < until
+            Application.DoEvents()
+        Loop
+        CallPrivate(searcher, "pnl5_Button1_Click", searcher, EventArgs.Empty)
+        CallPrivate(searcher, "pnl5_Button2_Click", searcher, EventArgs.Empty)
+        Assert.Equal({Path.Combine(folder, "empty")}, searcher.pnl5_ListBox_emptyfolders.Items.Cast(Of String)().Select(Function(x) Replace(x, "\", "/").TrimEnd("/"c)))
+        Assert.Equal({Path.Combine(folder, "zero.txt")}, searcher.pnl5_ListBox_zerofiles.Items.Cast(Of String)().Select(Function(x) Replace(x, "\", "/")))
+        searcher.Close()
+    End Sub
+
+    <Fact>
     Public Sub MapperListsSubfoldersLargestFirst()
         NewDataFolder()
         Dim folder = NewFolder()
