@@ -196,6 +196,90 @@ Partial Public Class Form1
         build_info_pages()
     End Sub
 
+    Private Sub WebBrowser1_DocumentCompleted(sender As Object, e As WebBrowserDocumentCompletedEventArgs) Handles WebBrowser1.DocumentCompleted
+        read_update_page(WebBrowser1.DocumentText)
+    End Sub
+
+    ''' <summary>
+    ''' Reads the update check's page: a line "program=" with the newest program version and a line
+    ''' "database=" with the id of the newest database. What is newer, and checked for (chk_PGnow,
+    ''' chk_DBnow), becomes a message of type 1 or 2 in BGW.tmp and a download button.
+    ''' </summary>
+    Public Sub read_update_page(ByVal page As String)
+        Dim x As Integer
+        Dim msg As String = ""
+        For Each line As String In Split(Replace(page, vbCr, ""), vbLf)
+            If LCase(Mid(line, 1, 8)) = "program=" And chk_PGnow Then
+                If New Version(Trim(Mid(line, 9))) > New Version(Split(Application.ProductVersion, "+")(0)) Then
+                    AC_updateAvailableProgram = True
+                    msg = "1>A New PROGRAM Version " & Trim(Mid(line, 9)) & " Is Available."
+                End If
+            ElseIf LCase(Mid(line, 1, 9)) = "database=" And chk_DBnow Then
+                If Val(Mid(line, 10)) > Val(My.Computer.Registry.GetValue(acdb_registry_path, "Database Version", "1")) Then
+                    AC_updateAvailableDatabase = True
+                    PictureBox_S3.Tag = Trim(Mid(line, 10))
+                    msg = "2>A New DATABASE Is Available To Download [" & PictureBox_S3.Tag & "]"
+                End If
+            Else
+                Continue For
+            End If
+            If msg <> "" Then
+                x = FreeFile()
+                FileOpen(x, BGW_tempfile, OpenMode.Append, OpenAccess.Write, OpenShare.Shared)
+                PrintLine(x, msg)
+                FileClose(x)
+                Label_infoB.Text = "New Message Click To View"
+                Label_infoB.Enabled = True
+                Label_infoB.Cursor = Cursors.Hand
+                Label_infoT.Text = Mid(msg, 3)
+                updatemsg_shown = True
+                msg = ""
+            End If
+        Next
+        With PictureBox_S2
+            .Visible = AC_updateAvailableProgram
+            .Enabled = AC_updateAvailableProgram
+            .BackColor = Color.Blue
+            .Cursor = Cursors.Hand
+        End With
+        With PictureBox_S3
+            .Visible = AC_updateAvailableDatabase
+            .Enabled = AC_updateAvailableDatabase
+            .BackColor = Color.Green
+            .Cursor = Cursors.Hand
+        End With
+        ToolTip1.SetToolTip(PictureBox_S2, "Download The New Program Version")
+        ToolTip1.SetToolTip(PictureBox_S3, "Download The New Database")
+        Panel_Control_Links_Resize(Panel_Control_Links, EventArgs.Empty)
+        If AC_updateAvailableProgram And ac3_pro_version = 2 And My.Computer.Registry.GetValue(acdb_registry_path, "Auto Program Updates Only Available In PRO Version ", "") = "Checked" Then Form7.Show()
+    End Sub
+
+    Private Sub PictureBox_S2_Click(sender As Object, e As EventArgs) Handles PictureBox_S2.Click
+        Form7.Show()
+    End Sub
+
+    Private Sub PictureBox_S3_Click(sender As Object, e As EventArgs) Handles PictureBox_S3.Click
+        Dim frm As New Form3
+        With frm
+            .Text = Application.ProductName & " Database Download"
+            .Icon = Me.Icon
+            .Tag = PictureBox_S3.Tag
+            .Show()
+        End With
+    End Sub
+
+    Private Sub PictureBox_facebook_Click(sender As Object, e As EventArgs) Handles PictureBox_facebook.Click
+        System.Diagnostics.Process.Start(AC_URL_Facebook)
+    End Sub
+
+    Private Sub PictureBox_twitter_Click(sender As Object, e As EventArgs) Handles PictureBox_twitter.Click
+        System.Diagnostics.Process.Start(AC_URL_Twitter)
+    End Sub
+
+    Private Sub PictureBox_AW_Click(sender As Object, e As EventArgs) Handles PictureBox_AW.Click
+        System.Diagnostics.Process.Start("www.software-vendor.example")
+    End Sub
+
     Private Sub Label_Skip_Click(sender As Object, e As EventArgs) Handles Label_Skip.Click
         skip_search = True
     End Sub

@@ -1716,6 +1716,8 @@ crpnotonwinxp:
     Public AC_URL_CheckForUpdate As String = "www.vendor.example/ac3/ac3filelist.htm"
     Public AC_URL_UpdateDatabase As String = "www.vendor.example/ac3dbcodes.htm"
     Public AC_URL_Upgrade2Pro As String = "https://www.vendor.example/products/atomiccleaner3-pro"
+    Public AC_URL_Facebook As String = "https://www.vendor.example/facebook"
+    Public AC_URL_Twitter As String = "https://www.vendor.example/twitter"
     Public UpdateDatabaseSaveLocation As String = acappdatapath & "\dbs\"
     Public AC_updateAvailableProgram As Boolean = False
     Public AC_updateAvailableDatabase As Boolean = False

@@ -1,4 +1,20 @@
 Module Module5
+    ''' <summary>
+    ''' The program's addresses have no scheme ("www.vendor.example/..."); downloads need one.
+    ''' </summary>
+    Public Function web_address(ByVal url As String) As String
+        If InStr(url, "://") = 0 Then url = "http://" & url
+        Return url
+    End Function
+
+    ''' <summary>
+    ''' The folder of an address, where the files it names lie.
+    ''' </summary>
+    Public Function web_folder(ByVal url As String) As String
+        url = web_address(url)
+        Return Mid(url, 1, InStrRev(url, "/"))
+    End Function
+
     Public CFP_myApps As New List(Of String)
     Public CFP_myAppsPath As New List(Of String)
     Public CFP_lastitem As Integer

@@ -1,5 +1,3 @@
-Imports System.IO
-
 Public Class ScanTests
     Private f As Form1
     Private selectedFolder, unselectedFolder As String

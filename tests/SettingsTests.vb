@@ -1,5 +1,3 @@
-Imports System.IO
-
 Public Class SettingsTests
     ''' <summary>The panel that the User Own Items page's ADD and REMOVE buttons read.</summary>
     Private Function UserOwnPanel(ParamArray parts() As Control) As Panel

@@ -1,5 +1,3 @@
-Imports System.IO
-
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 ''' <summary>
@@ -78,4 +76,16 @@ Public Module MessageBoxes
                            End Sub
         t.Start()
     End Sub
+End Module
+
+Public Module StandIn
+    Public ReadOnly Property StubsFolder As String
+        Get
+            Return IO.Path.GetFullPath(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "stubs"))
+        End Get
+    End Property
+
+    Public Function StartStandIn() As StandInServer
+        Return New StandInServer()
+    End Function
 End Module

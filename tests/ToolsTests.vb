@@ -1,5 +1,3 @@
-Imports System.IO
-
 ''' <summary>The Pro tools run behind the licence check: each test sets the PRO state itself.</summary>
 Public Class ToolsTests
     <Fact>
