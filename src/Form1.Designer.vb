@@ -185,6 +185,8 @@ Partial Class Form1
         Me.LblLicence.Text = ""
         Me.Label_infoB.AutoSize = True
         Me.Label_infoB.Text = "No Messages."
+        Me.pb_btn1.BackgroundImageLayout = ImageLayout.Stretch
+        Me.pb_btn2.BackgroundImageLayout = ImageLayout.Stretch
         Me.Label_Skip.Cursor = Cursors.Hand
         Me.Label_stop.Cursor = Cursors.Hand
         Me.Shutdown_CheckBox.AutoSize = True

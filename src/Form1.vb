@@ -92,7 +92,7 @@ Partial Public Class Form1
         Application.DoEvents()
         'Save data to registry when PC is shutdonw etc
 
-        My.Computer.Registry.SetValue(acdb_registry_path, "Last Used", Now(), RegistryValueKind.String)
+        My.Computer.Registry.SetValue(acdb_registry_path, "Last Used", Now().ToString, RegistryValueKind.String)
 
         ' Each delete has its own Try so a missing or locked file does not stop the later deletes
         ' or the state saving.
