@@ -254,7 +254,7 @@ Module Module2
     Private Sub dd_selectionchange(ByVal sender As Object, e As EventArgs)
         ' The selected index is saved as text, -1 when the selection is cleared. The load code
         ' reads it back with Val.
-        My.Computer.Registry.SetValue(acdb_registry_path, sender.Tag, sender.selectedindex, RegistryValueKind.String)
+        My.Computer.Registry.SetValue(acdb_registry_path, sender.Tag, sender.selectedindex.ToString, RegistryValueKind.String)
     End Sub
 
 
@@ -267,23 +267,23 @@ Module Module2
                 ' CheckState is stored as a string, which gives its enum name ("Checked" or
                 ' "Unchecked"). Those are exactly the strings the load code matches when it reads
                 ' the value back.
-                My.Computer.Registry.SetValue(acdb_registry_path, sender.Tag, sender.CheckState, RegistryValueKind.String)
+                My.Computer.Registry.SetValue(acdb_registry_path, sender.Tag, sender.CheckState.ToString, RegistryValueKind.String)
             End If
         ElseIf sender.text = "CREATE LOG FILE>" Then
             If sender.name = "Settings CheckBox" Then
-                My.Computer.Registry.SetValue(acdb_registry_path, sender.Tag, sender.CheckState, RegistryValueKind.String)
+                My.Computer.Registry.SetValue(acdb_registry_path, sender.Tag, sender.CheckState.ToString, RegistryValueKind.String)
             End If
         ElseIf sender.text = "WARN ABOUT OPEN WEB BROWSERS>" Then
             If sender.name = "Settings CheckBox" Then
-                My.Computer.Registry.SetValue(acdb_registry_path, sender.Tag, sender.CheckState, RegistryValueKind.String)
+                My.Computer.Registry.SetValue(acdb_registry_path, sender.Tag, sender.CheckState.ToString, RegistryValueKind.String)
             End If
         ElseIf sender.text = "SEND TO VAULT (PRO Version Only)>" Then
             If sender.name = "Settings CheckBox" Then
-                My.Computer.Registry.SetValue(acdb_registry_path, sender.Tag, sender.CheckState, RegistryValueKind.String)
+                My.Computer.Registry.SetValue(acdb_registry_path, sender.Tag, sender.CheckState.ToString, RegistryValueKind.String)
             End If
         ElseIf sender.text = "AUTO PROGRAM UPDATES (PRO Version Only)>" Then
             If sender.name = "Settings CheckBox" Then
-                My.Computer.Registry.SetValue(acdb_registry_path, sender.Tag, sender.CheckState, RegistryValueKind.String)
+                My.Computer.Registry.SetValue(acdb_registry_path, sender.Tag, sender.CheckState.ToString, RegistryValueKind.String)
             End If
         Else
             ' Setting updateCheckbox to False lets this checkbox change without copying the change

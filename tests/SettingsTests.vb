@@ -12,6 +12,21 @@ Public Class SettingsTests
         GetType(Form1).Assembly.GetType("Atomic_Cleaner_2.Module4").GetMethod(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).Invoke(Nothing, {sender, Nothing})
     End Sub
 
+    Private Function SettingsCheckBox(f As Form1, text As String) As CheckBox
+        Return f.Panel_Start_Right.Controls.Cast(Of Control)().SelectMany(Function(p) p.Controls.Cast(Of Control)()).OfType(Of CheckBox)().Single(Function(c) c.Text = text)
+    End Function
+
+    <Fact>
+    Public Sub SettingsCheckBoxIsSavedAndShownAgain()
+        Dim f = NewDataFolder()
+        build_font()
+        general_settings()
+        CallPrivate(SettingsCheckBox(f, "CREATE LOG FILE>"), "OnClick", EventArgs.Empty)
+        Assert.Equal("Checked", My.Computer.Registry.GetValue(acdb_registry_path, "SaveLog", ""))
+        general_settings()
+        Assert.True(SettingsCheckBox(f, "CREATE LOG FILE>").Checked)
+    End Sub
+
     <Fact>
     Public Sub AddedUserOwnFileItemIsKeptAcrossARestart()
         Dim f = NewDataFolder()
