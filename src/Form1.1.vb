@@ -220,8 +220,6 @@ Partial Public Class Form1
                     PictureBox_S3.Tag = Trim(Mid(line, 10))
                     msg = "2>A New DATABASE Is Available To Download [" & PictureBox_S3.Tag & "]"
                 End If
-            Else
-                Continue For
             End If
             If msg <> "" Then
                 x = FreeFile()
