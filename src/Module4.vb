@@ -955,7 +955,7 @@ Module Module4
         Next
     End Sub
 
-    Private Sub btn1_remove_mousedown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub btn1_remove_mousedown(ByVal sender As Object, ByVal e As System.EventArgs)
         Dim p1 As Panel = sender.parent                     'panel object that contains control that is being edited
         Dim box1 As CheckedListBox
         Dim checked_cnt As Integer = 0
@@ -1015,7 +1015,7 @@ Module Module4
         Next
     End Sub
 
-    Private Sub btn1_add_mousedown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub btn1_add_mousedown(ByVal sender As Object, ByVal e As System.EventArgs)
         Dim save_item As String = "DATA>"
         Dim p1 As Panel = sender.parent                     'panel object that contains control that is being edited
         Dim data1 As String = ""
@@ -1092,7 +1092,7 @@ Module Module4
         Form1.Panel_Controls.Enabled = True
     End Sub
 
-    Private Sub btn2_mousedown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub btn2_mousedown(ByVal sender As Object, ByVal e As System.EventArgs)
         Try
             ' Regedit reopens at the key stored in its LastKey value, so this sets where it will
             ' open. A failure here is ignored and regedit is still started.
@@ -1112,7 +1112,7 @@ Module Module4
         End Try
     End Sub
 
-    Private Sub btn3_mousedown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub btn3_mousedown(ByVal sender As Object, ByVal e As System.EventArgs)
         Dim FBD As FolderBrowserDialog = New FolderBrowserDialog
         With FBD
             .RootFolder = Environment.SpecialFolder.MyComputer
@@ -1131,7 +1131,7 @@ Module Module4
         Next
     End Sub
 
-    Private Sub btnC_mousedown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+    Private Sub btnC_mousedown(ByVal sender As Object, ByVal e As System.EventArgs)
         ' The CANCEL button sits in AddRemovePanel, so its grandparent is the userown_locations
         ' panel whose children are cleared.
         Dim p1 As Panel = sender.parent

@@ -28,12 +28,23 @@ Public Class SettingsTests
     End Sub
 
     <Fact>
-    Public Sub AddedUserOwnFileItemIsKeptAcrossARestart()
+    Public Sub AddRefusesAnEmptyFieldAndKeepsAFileItemAcrossARestart()
         Dim f = NewDataFolder()
-        Dim add As New Button With {.Name = "btn1", .Tag = "File"}
-        UserOwnPanel(New TextBox With {.Name = "txt1", .Text = "/tmp/logs"}, New TextBox With {.Name = "txt2", .Text = "*.log"}, New Label With {.Name = "lbl1"}, New Label With {.Name = "lbl2"}, add)
-        CallModule4("btn1_add_mousedown", add)
+        build_font()
+        build_graphic_bmps()
+        f.Show()
+        build_userown_page(f.Panel_Start_Right)
+        Dim page = f.Panel_Start_Right.Controls("userown_locations")
+        CallPrivate(page.Controls("btnAdd"), "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0))
+        Dim fields = page.Controls("AddRemovePanel")
+        fields.Controls("txt1").Text = "/tmp/logs"
+        CType(fields.Controls("btn1"), Button).PerformClick()
+        Assert.Equal(Drawing.Color.Red, fields.Controls("lbl2").ForeColor)
+        Assert.Equal(0, f.CLB_userown.Items.Count)
+        fields.Controls("txt2").Text = "*.log"
+        CType(fields.Controls("btn1"), Button).PerformClick()
         SaveOnClose(f)
+        f.Dispose()
         Assert.Contains("DATA>File>/tmp/logs>*.log>1", File.ReadAllLines(acdb_userown))
 
         Atomic_Cleaner_2.My.MyProject.Forms.Form1 = Nothing
