@@ -374,6 +374,7 @@ Partial Public Class Form1
         Dim i As Integer
         Dim x As Integer
         Dim location As String
+        Dim waiting As String = ""
         Dim blocks = read_definitions()
         If BGW_Running Then BackgroundWorker1.ReportProgress(-2)
         For i = CFP_lastitem + 1 To blocks.Count - 1
@@ -394,8 +395,10 @@ Partial Public Class Form1
         CFP_listComplete = True
         If BGW_Running Then
             BackgroundWorker1.ReportProgress(-1)
+            ' An area that an earlier check of this session found already waits in menuitems_new.dat.
+            If My.Computer.FileSystem.FileExists(acdb_menuitems_new) Then waiting = My.Computer.FileSystem.ReadAllText(acdb_menuitems_new)
             For i = 0 To CFP_myApps.Count - 1
-                If Not CLB_MenuItems.Items.Contains(CFP_myApps(i)) Then
+                If Not CLB_MenuItems.Items.Contains(CFP_myApps(i)) And InStr(waiting, "=" & CFP_myApps(i) & "|") = 0 Then
                     x = FreeFile()
                     FileOpen(x, BGW_tempfile, OpenMode.Append, OpenAccess.Write, OpenShare.Shared)
                     PrintLine(x, "6>Found New Menu Item " & CFP_myApps(i))

@@ -547,7 +547,7 @@ Module Module1
                 .Font = acdb_font
                 .Cursor = Cursors.Hand
             End With
-            AddHandler mychk.CheckStateChanged, AddressOf cb_selectAll_value_changed
+            AddHandler mychk.CheckedChanged, AddressOf cb_selectAll_value_changed
             myintTop = myintTop + mychk.Height + 2
             Form1.Panel_Start_Right.Controls.Add(mychk)
             '
@@ -674,7 +674,7 @@ Module Module1
                     End With
                     '
                     'add handler for check box changed
-                    AddHandler mynewchk.CheckStateChanged, AddressOf sub_menuitem_click
+                    AddHandler mynewchk.CheckedChanged, AddressOf sub_menuitem_click
                     '
                     'add the tooltip text to the menu item
                     Try

@@ -233,7 +233,7 @@ Module Module2
             ' Handlers are attached only after the checkbox and dropdown have taken their stored
             ' state, so loading a panel never writes to the registry or pushes check changes onto
             ' Panel_Start_Right.
-            AddHandler cb.CheckStateChanged, AddressOf cb_checkchange
+            AddHandler cb.CheckedChanged, AddressOf cb_checkchange
             AddHandler dd.SelectedIndexChanged, AddressOf dd_selectionchange
 
             ' The panel name is msgL. The clean and analyse handlers use it as the prefix that

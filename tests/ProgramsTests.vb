@@ -16,6 +16,7 @@ Public Class ProgramsTests
         f.CLB_MenuItems.Items.Add("APPS>OLD>CACHE>", True)
         f.CLB_FileLocation.Items.Add("|x")
         RunBackgroundCheck(f, False)
+        RunBackgroundCheck(f, False)
         Assert.Contains("6>Found New Menu Item APPS>NEW>CACHE>", File.ReadAllText(BGW_tempfile))
         SaveOnClose(f)
 
@@ -25,6 +26,7 @@ Public Class ProgramsTests
         Dim index = f.CLB_MenuItems.Items.IndexOf("APPS>NEW>CACHE>")
         Assert.False(f.CLB_MenuItems.GetItemChecked(index))
         Assert.Equal({"APPS>NEW>CACHE>"}, f.CLB_NewMenuItems.Items.Cast(Of String)())
+        Assert.Single(f.CLB_MenuItems.Items.Cast(Of String)(), "APPS>NEW>CACHE>")
         Assert.False(File.Exists(acdb_menuitems_new))
     End Sub
 

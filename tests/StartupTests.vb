@@ -22,6 +22,22 @@ Public Class StartupTests
     End Sub
 
     <Fact>
+    Public Sub GroupBoxAndSelectAllTickAndUntickTheirItems()
+        Dim f = NewDataFolder()
+        build_font()
+        f.CLB_MenuItems.Items.AddRange({"SYSTEM>TEMP>FILES>", "SYSTEM>TEMP>LOGS>"})
+        settings_build_sub_menu("SYSTEM>")
+        Dim group = f.Panel_Start_Right.Controls.OfType(Of Panel)().Single().Controls("Settings CheckBox")
+        CallPrivate(group, "OnClick", EventArgs.Empty)
+        Assert.Equal(2, f.CLB_MenuItems.CheckedItems.Count)
+        Assert.StartsWith("2 Currently Selected Items", f.Label_selected.Text)
+        Dim selectAll = f.Panel_Start_Right.Controls.OfType(Of CheckBox)().Single(Function(c) c.Text = "Select All")
+        CallPrivate(selectAll, "OnClick", EventArgs.Empty)
+        CallPrivate(selectAll, "OnClick", EventArgs.Empty)
+        Assert.Equal(0, f.CLB_MenuItems.CheckedItems.Count)
+    End Sub
+
+    <Fact>
     Public Sub ShippedKeysGiveNoProVersion()
         NewDataFolder()
         My.Computer.Registry.SetValue(acdb_registry_path, "Date Pro", New Date(2014, 1, 1).ToShortDateString)
