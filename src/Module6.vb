@@ -801,7 +801,7 @@ Module Module6
             If ip_used_acfont = True Then
                 .Height = acdb_font.Height
             Else
-                .Height = System.Windows.Forms.Control.DefaultFont.Height
+                .Height = InfoLabel.PreferredHeight
             End If
             .Tag = ip_linkto
             .Visible = True
