@@ -40,12 +40,14 @@ Public Class StartupTests
     <Fact>
     Public Sub ShippedKeysGiveNoProVersion()
         NewDataFolder()
-        My.Computer.Registry.SetValue(acdb_registry_path, "Date Pro", New Date(2014, 1, 1).ToShortDateString)
-        My.Computer.Registry.SetValue(acdb_registry_path, "Licence", "NO LICENCE KEYS IN THIS BUILD")
-        check_if_pro_version()
-        Assert.Equal(1, ac3_pro_version)
-        My.Computer.Registry.SetValue(acdb_registry_path, "Date Pro", Now.ToShortDateString)
-        check_if_pro_version()
-        Assert.Equal(1, ac3_pro_version)
+        For Each day In {New Date(2014, 1, 1), New Date(2014, 1, 2)}
+            My.Computer.Registry.SetValue(acdb_registry_path, "Date Pro", day.ToShortDateString)
+            My.Computer.Registry.CurrentUser.OpenSubKey("Software\LannoVan\Atomic Cleaner", True).DeleteValue("Licence", False)
+            check_if_pro_version()
+            Assert.Equal(1, ac3_pro_version)
+            My.Computer.Registry.SetValue(acdb_registry_path, "Licence", "")
+            check_if_pro_version()
+            Assert.Equal(1, ac3_pro_version)
+        Next
     End Sub
 End Class
