@@ -117,11 +117,17 @@ Partial Public Class Form1
             BGW_myc_updating = True
             Call update_mycomputer()
             ' The snapshot is copied only after a redraw, so the next tick compares against what
-            ' is on screen.
+            ' is on screen: the values themselves, as a DriveInfo reads the disk at each access.
             ReDim BGW_myc_drives_previous(0)
             For F As Integer = 0 To BGW_myc_drives.Count - 1
                 ReDim Preserve BGW_myc_drives_previous(F)
-                BGW_myc_drives_previous(F) = BGW_myc_drives(F)
+                Dim D As DriveInfo = BGW_myc_drives(F)
+                Try
+                    BGW_myc_drives_previous(F) = New With {D.Name, D.AvailableFreeSpace, D.DriveFormat, D.DriveType, D.TotalFreeSpace, D.TotalSize, D.VolumeLabel}
+                Catch ex As Exception
+                    ' A drive that cannot be read, such as one not ready, keeps its DriveInfo.
+                    BGW_myc_drives_previous(F) = D
+                End Try
             Next F
         End If
         If BGW_myc_stoprun = False Then

@@ -1725,7 +1725,7 @@ crpnotonwinxp:
     Public BGW_savedatafile As String = acappdatapath & "\BGWdatafile.dat"
     Public BGW_resumesearch As Boolean = False
     Public BGW_myc_drives(0) As DriveInfo
-    Public BGW_myc_drives_previous(0) As DriveInfo
+    Public BGW_myc_drives_previous(0) As Object
     Public my_pathname As String = ""
     Public my_filename As String = ""
     Public my_vault As String = acappdatapath & "\vault"

@@ -1,13 +1,21 @@
 Public Class DrivesTests
     <Fact>
-    Public Sub MyDrivesShowsATilePerDriveAndKeepsTicking()
+    Public Sub MyDrivesShowsATilePerDriveAndRedrawsWhenFreeSpaceChanges()
         Dim f = NewDataFolder()
         build_font()
         build_mycomputer()
         CallPrivate(f, "Timer_mycomputer_Tick", f, EventArgs.Empty)
+        Dim tile = f.Panel_Start_Right.Controls.OfType(Of Panel)().First()
         CallPrivate(f, "Timer_mycomputer_Tick", f, EventArgs.Empty)
+        Assert.False(tile.IsDisposed)
         Assert.Equal(My.Computer.FileSystem.Drives.Count, f.Panel_Start_Right.Controls.OfType(Of Panel)().Count())
         Assert.True(f.Timer_mycomputer.Enabled)
+
+        Dim big = Path.Combine(NewFolder(), "big.tmp")
+        File.WriteAllBytes(big, New Byte(67108863) {})
+        CallPrivate(f, "Timer_mycomputer_Tick", f, EventArgs.Empty)
+        File.Delete(big)
+        Assert.True(tile.IsDisposed)
     End Sub
 
     <Fact>
