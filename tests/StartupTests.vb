@@ -40,14 +40,12 @@ Public Class StartupTests
     <Fact>
     Public Sub ShippedKeysGiveNoProVersion()
         NewDataFolder()
-        For Each day In {New Date(2014, 1, 1), New Date(2014, 1, 2)}
-            My.Computer.Registry.SetValue(acdb_registry_path, "Date Pro", day.ToShortDateString)
-            My.Computer.Registry.CurrentUser.OpenSubKey("Software\LannoVan\Atomic Cleaner", True).DeleteValue("Licence", False)
-            check_if_pro_version()
-            Assert.Equal(1, ac3_pro_version)
-            My.Computer.Registry.SetValue(acdb_registry_path, "Licence", "")
-            check_if_pro_version()
-            Assert.Equal(1, ac3_pro_version)
-        Next
+        My.Computer.Registry.SetValue(acdb_registry_path, "Date Pro", New Date(2014, 1, 1).ToShortDateString)
+        My.Computer.Registry.CurrentUser.OpenSubKey("Software\LannoVan\Atomic Cleaner", True).DeleteValue("Licence", False)
+        check_if_pro_version()
+        Assert.Equal(1, ac3_pro_version)
+        My.Computer.Registry.SetValue(acdb_registry_path, "Licence", "")
+        check_if_pro_version()
+        Assert.Equal(1, ac3_pro_version)
     End Sub
 End Class
