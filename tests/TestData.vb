@@ -81,7 +81,7 @@ End Module
 Public Module StandIn
     Public ReadOnly Property StubsFolder As String
         Get
-            Return IO.Path.GetFullPath(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "stubs"))
+            Return IO.Path.GetFullPath(IO.Path.Combine(IO.Path.GetDirectoryName(GetType(StandInServer).Assembly.Location), "..", "..", "..", "..", "stubs"))
         End Get
     End Property
 
