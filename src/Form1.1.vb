@@ -381,7 +381,7 @@ Partial Public Class Form1
             If BGW_Running Then
                 ' The state stays as it is for RunWorkerCompleted to save.
                 If BGW_cancelRun Then Exit Sub
-                BackgroundWorker1.ReportProgress(i * 100 / blocks.Count)
+                If CInt(i * 100 / blocks.Count) <> CInt((i - 1) * 100 / blocks.Count) Then BackgroundWorker1.ReportProgress(i * 100 / blocks.Count)
             Else
                 Me.Text = Application.ProductName & " Checking For Programs " & CStr(CInt(i * 100 / blocks.Count)) & " % "
             End If
