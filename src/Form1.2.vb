@@ -403,7 +403,9 @@ Partial Public Class Form1
             tempTB.DrawImage(My.Resources.header, destR, sizeR, GraphicsUnit.Pixel)
         End If
 
+        tempTB.Dispose()
         With PictureBox_topbanner_holder
+            If .BackgroundImage IsNot Nothing Then .BackgroundImage.Dispose()
             .BackgroundImage = tempTBOUT
             .BackgroundImageLayout = ImageLayout.Stretch
             .Refresh()

@@ -266,9 +266,9 @@ insertfolders:
                     Loop
                     folderpath = Mid(m_value(i), 1, startpos)
 
-                    ' endpos ends on the "\" after the wildcard segment, and relfolder keeps the
-                    ' rest of the path from that "\" on.
-                    Do While endpos < Len(m_value(i))
+                    ' endpos ends on the "\" after the wildcard segment (or past the end), and
+                    ' relfolder keeps the rest of the path from that "\" on.
+                    Do While endpos <= Len(m_value(i))
                         If Mid(m_value(i), endpos, 1) = "\" Then Exit Do
                         endpos = endpos + 1
                     Loop

@@ -45,9 +45,9 @@ get_filepath_reg:
         'Check for Error
         If my_regpath1 = "Error" Or my_regkey1 = "Error" Then Exit Sub
 
-        ' The path must begin with the hive name. "Error" comes back only when the value name is
-        ' missing.
-        my_pathname = CStr(My.Computer.Registry.GetValue(my_regpath1, my_regkey1, "Error"))
+        ' The path must begin with the hive name. "Error" comes back when the key or the value
+        ' name is missing.
+        my_pathname = CStr(If(My.Computer.Registry.GetValue(my_regpath1, my_regkey1, "Error"), "Error"))
 
         If my_pathname = "Error" Then Exit Sub
         GoTo get_filepath_continue
@@ -180,7 +180,7 @@ get_filepath_continue:
                 my_count = my_count + 1
             End While
 
-            If my_count2 = 2 Then
+            If my_count2 >= 2 Then
                 'Find second % sign
                 my_count = 2
                 While my_count < Len(my_dospath) + 1
@@ -192,8 +192,9 @@ get_filepath_continue:
                 End While
             Else
                 write_error("SubName=check_for_dos_pathtype", LB_decryptor.Items.Item(0), "Only 1 % sign in path", Err.Description)
+                Exit Sub
             End If
-            ' With exactly two % signs, "%TEMP%\A\" has its second % at position 6, so the name is
+            ' With two or more % signs, "%TEMP%\A\" has its second % at position 6, so the name is
             ' "TEMP" and the remainder is "\A\".
             my_systemname = Mid(my_dospath, 2, my_count2 - 2)
             my_systemvalue = Mid(my_dospath, my_count2 + 1)

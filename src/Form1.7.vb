@@ -131,8 +131,8 @@ exit_path2:
         Catch ex As Exception
             write_error("SubName=get_files", LB_decryptor.Items(0), "SearchLevel=" & my_search_sub_folders & vbNewLine & "PathName=" & my_pathname & vbNewLine & "FileName=" & my_filename, Err.Description)
         End Try
-        Try
-            For i = 0 To my_files_array.Count - 1
+        For i = 0 To my_files_array.Count - 1
+            Try
                 Dim skip As Boolean = False
                 If skip = False Then
                     For t = 0 To my_excludes.Count - 1
@@ -216,8 +216,8 @@ exit_path2:
                     FileClose(int_sv_file)
                 End If
 exit_t:
-            Next
-        Catch ex As Exception
-        End Try
+            Catch ex As Exception
+            End Try
+        Next
     End Sub
 End Class

@@ -169,10 +169,6 @@ Partial Public Class Form1
             End If
 
         Next
-        ' DoWork clears BGW_ReRun, so this restart happens once for each request made during the
-        ' run.
-        If BGW_ReRun Then BackgroundWorker1.RunWorkerAsync()
-
         If BGW_cancelRun Then
             Me.Text = Application.ProductName & " Saving Background Search Data. Please Wait."
             Me.Refresh()
@@ -224,6 +220,9 @@ Partial Public Class Form1
         End If
         Me.Text = Application.ProductName
         BGW_Running = False
+        ' DoWork clears BGW_ReRun, so this restart happens once for each request made during the
+        ' run, after this run's data is saved.
+        If BGW_ReRun Then BackgroundWorker1.RunWorkerAsync()
 
     End Sub
 

@@ -71,6 +71,7 @@ Partial Public Class Form1
         For I = 0 To UBound(nameregkeys)
             My.Computer.Registry.SetValue(acdb_registry_path + "\" + "loaded", nameregkeys(I), False) 'False
         Next
+        objRegistryKey.Close()
     End Sub
 
     ''' <summary>

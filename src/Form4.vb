@@ -225,6 +225,7 @@ Public Class Form4
                 area_destination = New Rectangle((canvas1.Width) - width_destination, (canvas1.Height) - height_destination, width_destination, height_destination)
 
                 graphic1.DrawImage(My.Resources.logo_transparent, area_destination, area_source, GraphicsUnit.Pixel)
+                If .Image IsNot Nothing Then .Image.Dispose()
                 .Image = canvas1
                 .BackColor = Me.BackColor
 
@@ -232,6 +233,7 @@ Public Class Form4
 
             End Try
         End With
+        graphic1.Dispose()
 
     End Sub
 
@@ -341,6 +343,7 @@ Public Class Form4
                 area_destination = New Rectangle((canvas1.Width) - width_destination, (canvas1.Height) - height_destination, width_destination, height_destination)
 
                 graphic1.DrawImage(My.Resources.logo_transparent, area_destination, area_source, GraphicsUnit.Pixel)
+                If .Image IsNot Nothing Then .Image.Dispose()
                 .Image = canvas1
                 .BackColor = Me.BackColor
 
@@ -348,6 +351,7 @@ Public Class Form4
 
             End Try
         End With
+        graphic1.Dispose()
     End Sub
 
     Private Sub pb_btn2_MouseClick(sender As Object, e As MouseEventArgs) Handles pb_btn2.MouseClick
@@ -443,6 +447,7 @@ Public Class Form4
                 area_destination = New Rectangle((canvas1.Width) - width_destination, (canvas1.Height) - height_destination, width_destination, height_destination)
 
                 graphic1.DrawImage(My.Resources.logo_transparent, area_destination, area_source, GraphicsUnit.Pixel)
+                If .Image IsNot Nothing Then .Image.Dispose()
                 .Image = canvas1
                 .BackColor = Me.BackColor
 
@@ -450,6 +455,7 @@ Public Class Form4
 
             End Try
         End With
+        graphic1.Dispose()
     End Sub
 
     Private Sub pb_btn3_MouseClick(sender As Object, e As MouseEventArgs) Handles pb_btn3.MouseClick

@@ -126,30 +126,33 @@ Public Class Form5
             freefileno = FreeFile()
             FileOpen(freefileno, my_vault_datafile, OpenMode.Input, OpenAccess.Read, OpenShare.Shared)
 
-            Do Until EOF(freefileno)
-                t = LineInput(freefileno)
+            Try
+                Do Until EOF(freefileno)
+                    t = LineInput(freefileno)
 
-                'GET I 
-                i = Mid(t, 1, InStr(t, ">") - 1)
-                t = Mid(t, InStr(t, ">") + 1)
+                    'GET I 
+                    i = Mid(t, 1, InStr(t, ">") - 1)
+                    t = Mid(t, InStr(t, ">") + 1)
 
-                'GET D 
-                d = Mid(t, 1, InStr(t, "<") - 1)
-                t = Mid(t, InStr(t, "<") + 1)
-                t = Mid(t, InStr(t, ">") + 1)
+                    'GET D 
+                    d = Mid(t, 1, InStr(t, "<") - 1)
+                    t = Mid(t, InStr(t, "<") + 1)
+                    t = Mid(t, InStr(t, ">") + 1)
 
-                'GET F & N 
-                f = Trim(Mid(t, 1, InStr(t, ">") - 1))
-                t = Trim(Mid(t, InStr(t, ">") + 1))
-                n = My.Computer.FileSystem.GetName(f)
-                Dim file As String = My.Computer.FileSystem.GetName(t)
+                    'GET F & N 
+                    f = Trim(Mid(t, 1, InStr(t, ">") - 1))
+                    t = Trim(Mid(t, InStr(t, ">") + 1))
+                    n = My.Computer.FileSystem.GetName(f)
+                    Dim file As String = My.Computer.FileSystem.GetName(t)
 
-                If d = checkstring Then
-                    If My.Computer.FileSystem.FileExists(t) Then
-                        numberofitems = numberofitems + 1
+                    If d = checkstring Then
+                        If My.Computer.FileSystem.FileExists(t) Then
+                            numberofitems = numberofitems + 1
+                        End If
                     End If
-                End If
-            Loop
+                Loop
+            Catch ex As Exception
+            End Try
             FileClose(freefileno)
             ' The count replaces the bare name only after the count pass has finished reading the
             ' area names.
@@ -331,6 +334,7 @@ Public Class Form5
                     Case ".bmp", ".png"
                         PictureBox1.Visible = True
                         Try
+                            If PictureBox1.Image IsNot Nothing Then PictureBox1.Image.Dispose()
                             PictureBox1.Image = Image.FromFile(t)
                         Catch ex As Exception
                             PictureBox1.Visible = False
@@ -443,33 +447,36 @@ Public Class Form5
 
                 FileOpen(freefileno, my_vault_datafile, OpenMode.Input, OpenAccess.Read, OpenShare.Shared)
 
-                Do Until EOF(freefileno)
-                    t = LineInput(freefileno)
+                Try
+                    Do Until EOF(freefileno)
+                        t = LineInput(freefileno)
 
-                    'GET I 
-                    i = Mid(t, 1, InStr(t, ">") - 1)
-                    t = Mid(t, InStr(t, ">") + 1)
+                        'GET I 
+                        i = Mid(t, 1, InStr(t, ">") - 1)
+                        t = Mid(t, InStr(t, ">") + 1)
 
-                    'GET D 
-                    d = Mid(t, 1, InStr(t, "<") - 1)
-                    t = Mid(t, InStr(t, "<") + 1)
-                    t = Mid(t, InStr(t, ">") + 1)
+                        'GET D 
+                        d = Mid(t, 1, InStr(t, "<") - 1)
+                        t = Mid(t, InStr(t, "<") + 1)
+                        t = Mid(t, InStr(t, ">") + 1)
 
-                    'GET F & N
-                    f = Trim(Mid(t, 1, InStr(t, ">") - 1))
-                    t = Trim(Mid(t, InStr(t, ">") + 1))
-                    n = My.Computer.FileSystem.GetName(f)
-                    Dim file As String = My.Computer.FileSystem.GetName(t)
+                        'GET F & N
+                        f = Trim(Mid(t, 1, InStr(t, ">") - 1))
+                        t = Trim(Mid(t, InStr(t, ">") + 1))
+                        n = My.Computer.FileSystem.GetName(f)
+                        Dim file As String = My.Computer.FileSystem.GetName(t)
 
-                    ' Both sides are trimmed because the area text keeps the space that came
-                    ' before " < ".
-                    If Trim(d) = Trim(area) Then
-                        Try
-                            My.Computer.FileSystem.MoveFile(t, f)
-                        Catch ex As Exception
-                        End Try
-                    End If
-                Loop
+                        ' Both sides are trimmed because the area text keeps the space that came
+                        ' before " < ".
+                        If Trim(d) = Trim(area) Then
+                            Try
+                                My.Computer.FileSystem.MoveFile(t, f)
+                            Catch ex As Exception
+                            End Try
+                        End If
+                    Loop
+                Catch ex As Exception
+                End Try
                 FileClose(freefileno)
                 ' The area entry is removed even if some of its moves failed.
                 CheckedListBox1.Items.RemoveAt(count)

@@ -200,7 +200,7 @@ Public Class Form6
     ''' unchecked roots are removed. Folders added through the dialog are only affected when their
     ''' text equals a drive root.
     ''' </summary>
-    Private Sub pnl1_CheckedListBox1_SelectedIndexChanged(sender As Object, e As EventArgs) Handles pnl1_CheckedListBox1.SelectedIndexChanged
+    Private Sub pnl1_CheckedListBox1_SelectedIndexChanged(sender As Object, e As EventArgs) Handles pnl1_CheckedListBox1.SelectedIndexChanged, pnl1_CheckedListBox1.MouseUp, pnl1_CheckedListBox1.KeyUp
         Dim selectedvalue As Boolean
         Dim ctr As Integer
         Dim ctr2 As Integer
@@ -882,7 +882,7 @@ Public Class Form6
                             If InStr(fn, ">", CompareMethod.Text) <> 0 Then
                                 fn = Mid(fn, InStr(fn, ">", CompareMethod.Text) + Len(">"))
                             End If
-                            If Trim(fn) = Trim(ch) Then
+                            If UCase(Trim(fn)) = UCase(Trim(ch)) Then
                                 fc = 1
                             End If
                         Next
@@ -1001,7 +1001,7 @@ Public Class Form6
                 bgmsg = LineInput(file_id)
                 If bgmsg <> "" Then
                     shortname = My.Computer.FileSystem.GetName(bgmsg)
-                    If Trim(item) = Trim(shortname) Then
+                    If UCase(Trim(item)) = UCase(Trim(shortname)) Then
                         ReDim Preserve tagged(tagged.Count)
                         tagged(tagged.Count - 1) = bgmsg
                     End If
@@ -1018,7 +1018,10 @@ Public Class Form6
                 bytedata(ctr, 0) = ctr
                 bytedata(ctr, 1) = My.Computer.FileSystem.GetName(tagged(ctr))
                 bytedata(ctr, 2) = tagged(ctr)
-                bytedata(ctr, 3) = My.Computer.FileSystem.GetFileInfo(tagged(ctr)).Length
+                Try
+                    bytedata(ctr, 3) = My.Computer.FileSystem.GetFileInfo(tagged(ctr)).Length
+                Catch ex As Exception
+                End Try
             End If
         Next
 
@@ -1201,7 +1204,7 @@ Public Class Form6
                     If My.Computer.FileSystem.DirectoryExists(currentfolder & currentfile) Then
                         lb.Items.Add(currentfolder & currentfile)
                         bgmsg1 = currentfolder & currentfile
-                        BackgroundWorker1.ReportProgress(-1)
+                        BackgroundWorker1.ReportProgress(-1, bgmsg1)
                         bgmsg2 = "Searched Folder Count " & ctr & " of " & lb.Items.Count
                         BackgroundWorker1.ReportProgress(-2)
                         If lb.Items.Count > 0 Then
@@ -1445,12 +1448,12 @@ Public Class Form6
                 exists = False
                 ' Skips folders already in the list. The check is a linear scan on each report.
                 For ctr = 0 To pnl4_ListBox1.Items.Count - 1
-                    If pnl4_ListBox1.Items(ctr) = bgmsg1 Then
+                    If pnl4_ListBox1.Items(ctr) = e.UserState Then
                         exists = True
                     End If
                 Next
                 If exists = False Then
-                    pnl4_ListBox1.Items.Add(bgmsg1)
+                    pnl4_ListBox1.Items.Add(e.UserState)
                 End If
             Case -2
                 pnl4_Label2.Text = bgmsg2

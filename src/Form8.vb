@@ -163,8 +163,9 @@ licence_found:
 
             Me.BackgroundImage = bmap1
         Catch ex As Exception
-            Me.BackColor = Color.FromArgb(0, 255, 192, 128)
+            Me.BackColor = Color.FromArgb(255, 255, 192, 128)
         End Try
+        g.Dispose()
     End Sub
 
     Private Sub Form8_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed

@@ -339,7 +339,7 @@ Module Module1
         Next i
         Call Form1_Panel_Start_Right_Controls_Clear()
         '
-        If sender.Text = UCase(Application.ProductName.ToString & " settings>") Then
+        If sender.Text = UCase("settings>") Then
             Call general_settings()
         Else
             Call settings_build_sub_menu(sender.text)
@@ -639,7 +639,7 @@ Module Module1
                         .ForeColor = acdb_graphics_forecolor_selected
                         .Top = myintTop
                         .Left = myintIndent * 3
-                        .Width = Form1.Panel_Start_left.ClientRectangle.Width - (.Left + .Left)
+                        .Width = Form1.Panel_Start_Right.ClientRectangle.Width - (.Left + .Left)
                         ' The Tag holds the full item path, such as "BROWSERS>CHROME>CACHE>".
                         ' sub_menuitem_click and the lookups below match on it, so it must equal
                         ' the CLB_MenuItems entry exactly.
@@ -680,7 +680,7 @@ Module Module1
                     Try
                         ' A missing help entry throws here, and the item is then shown without a
                         ' tooltip.
-                        Form1.ToolTip2.SetToolTip(mynewchk, Form1.CLB_MenuItems_Help.Items.Item(mysubcnt))
+                        Form1.ToolTip2.SetToolTip(mynewchk, Form1.CLB_MenuItems_Help.Items.Item(myfilefoundat))
                     Catch ex As Exception
 
                     End Try
@@ -1011,7 +1011,7 @@ Module Module1
         msg = msg & " System Info" & _
                         Environment.NewLine & " Operating System: " & My.Computer.Info.OSFullName & Environment.NewLine & _
                         " Processor: " & My.Computer.Registry.GetValue("HKEY_LOCAL_MACHINE\HARDWARE\DESCRIPTION\SYSTEM\CentralProcessor\0", "ProcessorNameString", Nothing) & _
-                        Environment.NewLine & (String.Format(" Memory: {0}.0GB RAM", Math.Round(My.Computer.Info.TotalPhysicalMemory / 1073741824, 2).ToString) & vbNewLine)
+                        Environment.NewLine & (String.Format(" Memory: {0}GB RAM", Math.Round(My.Computer.Info.TotalPhysicalMemory / 1073741824, 2).ToString) & vbNewLine)
         '
         'if new version is available
         If AC_updateAvailableProgram Then
@@ -1073,6 +1073,7 @@ Module Module1
             Catch ex As Exception
 
             End Try
+            grfc.Dispose()
         End With
         Form1.Panel_Start_Right.Controls.Add(mytitle)
         '
@@ -1230,6 +1231,7 @@ Module Module1
             End If
             original_background_rectangle = New Rectangle(acdb_graphic_bmp_background_logo.Width - mynewWidth, acdb_graphic_bmp_background_logo.Height - mynewHeight, mynewWidth, mynewHeight)
             mygraph.DrawImage(My.Resources.logo_transparent, original_background_rectangle, original_rectangle, GraphicsUnit.Pixel)
+            mygraph.Dispose()
             '
             'add background
             If ShowBackgroundImage = True Then

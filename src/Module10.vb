@@ -539,6 +539,7 @@ Module Module10
         Next i
         ' Outlines the full circle so that an all-white pie is still visible.
         g.DrawArc(Pens.Blue, grBack_start.X, grBack_start.Y, grBack_size.Width, grBack_size.Height, startAngle, sweepAngle)
+        g.Dispose()
     End Sub
 
     Private Sub loadform9(ByRef drivename As String)

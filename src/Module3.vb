@@ -1059,11 +1059,11 @@ Module Module3
     ''' <summary>
     ''' Worked example with a 300 x 60 client area and a border of 2. picCsize is 56, both labels
     ''' start at x = 58, lblLwidth = 300 - 112 - 4 = 184, and the clean picture sits at x = 242.
-    ''' With a font height of 15, lblSTop is 17 and lblSheight is 60 - 4 - 17 = 39. Without the
-    ''' clean picture, picCsize is 2, so the labels start at 4 and are 292 wide.
+    ''' With a font height of 15, lblSTop is 17 and lblSheight is 60 - 4 - 17 = 39. Without any of
+    ''' the three pictures, picCsize is 2, so the labels start at 4 and are 292 wide.
     ''' </summary>
     Private Sub main_panel_control_resize(sender As Object, e As System.EventArgs)
-        If picCleanVisible Then
+        If picCleanVisible Or picAnalyseVisable Or picSettingsVisable Then
 
             ' The icons are squares sized from the client height.
             picCsize = sender.clientrectangle.height - (picBborderDistance * 2) 'as area = width we already know

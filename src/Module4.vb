@@ -266,11 +266,11 @@ Module Module4
         Next
     End Sub
 
-    Private Sub clb_checkchange(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub clb_checkchange(ByVal sender As Object, ByVal e As System.Windows.Forms.ItemCheckEventArgs)
         Dim build_string As String
         Dim folder As String
         Dim file As String
-        Dim temp As String = sender.SelectedItem.ToString
+        Dim temp As String = sender.Items.Item(e.Index).ToString
 
         ' Splits the shown text at its last backslash, looking no further left than the second
         ' character. "C:\Temp\*.log" gives folder "C:\Temp" and file "*.log", so build_string is
@@ -284,13 +284,13 @@ Module Module4
         Next
         build_string = folder & ">" & file & ">"
 
-        ' Every stored entry containing build_string, compared without case, takes the list item's
-        ' checked state. The match ignores the type segment, so a file entry and a registry entry
-        ' with the same location and name change together.
+        ' Every stored entry containing build_string, compared without case, takes the list
+        ' item's new checked state. The match ignores the type segment, so a file entry and a
+        ' registry entry with the same location and name change together.
         For i = 0 To Form1.CLB_userown.Items.Count - 1
             temp = Form1.CLB_userown.Items(i)
             If InStr(Form1.CLB_userown.Items(i), build_string, CompareMethod.Text) Then
-                If sender.getitemchecked(sender.selectedindex) = True Then
+                If e.NewValue = CheckState.Checked Then
                     Form1.CLB_userown.SetItemChecked(i, True)
                 Else
                     Form1.CLB_userown.SetItemChecked(i, False)
@@ -435,10 +435,6 @@ Module Module4
                 .CheckOnClick = True
             End With
 
-            ' Each selection in this list copies its checked state back to the matching stored
-            ' entries through clb_checkchange.
-            AddHandler clb.SelectedValueChanged, AddressOf clb_checkchange
-
             For i As Integer = 0 To Form1.CLB_userown.Items.Count - 1
                 temp = Form1.CLB_userown.Items(i)
                 ' Only entries starting with data>file>, in any case, are listed here. Registry
@@ -460,6 +456,9 @@ Module Module4
                     End If
                 End If
             Next
+            ' Each tick change in this list, by mouse or keyboard, copies its new checked state
+            ' back to the matching stored entries through clb_checkchange.
+            AddHandler clb.ItemCheck, AddressOf clb_checkchange
             p1.Controls.Add(clb)
         End If
     End Sub
@@ -512,8 +511,6 @@ Module Module4
                 .CheckOnClick = True
             End With
 
-            AddHandler clb.SelectedValueChanged, AddressOf clb_checkchange
-
             For i As Integer = 0 To Form1.CLB_userown.Items.Count - 1
                 temp = Form1.CLB_userown.Items(i)
                 ' Same parsing as the files page, for entries starting with data>registry>; the
@@ -531,6 +528,9 @@ Module Module4
                     End If
                 End If
             Next
+            ' Each tick change in this list, by mouse or keyboard, copies its new checked state
+            ' back to the matching stored entries through clb_checkchange.
+            AddHandler clb.ItemCheck, AddressOf clb_checkchange
             p1.Controls.Add(clb)
         End If
     End Sub
@@ -845,7 +845,7 @@ Module Module4
         Dim p1 As Panel = sender.parent                     'panel object that contains control that is being edited
         Dim visible As Boolean = sender.checked
         If new_item_added = True Then
-            new_item_added_move_away(sender)
+            new_item_added_move_away(p1)
             If new_item_added_success = False Then Exit Sub
             new_item_added = False
         End If
@@ -904,7 +904,7 @@ Module Module4
         Dim p1 As Panel = sender.parent                     'panel object that contains control that is being edited
         Dim visible As Boolean = sender.checked
         If new_item_added = True Then
-            new_item_added_move_away(sender)
+            new_item_added_move_away(p1)
             If new_item_added_success = False Then Exit Sub
             new_item_added = False
         End If
@@ -1119,6 +1119,7 @@ Module Module4
             .ShowNewFolderButton = False
             .ShowDialog()
         End With
+        FBD.Dispose()
         ' Cancelling leaves SelectedPath empty, so nothing changes. A chosen path goes into txt1,
         ' whose TextChanged handler also marks the entry pending.
         If FBD.SelectedPath = "" Then Exit Sub

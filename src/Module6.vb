@@ -679,11 +679,9 @@ Module Module6
                 FileOpen(helpright_file, BGW_tempfile, OpenMode.Input, OpenAccess.Read, OpenShare.Shared)
                 Do While Not EOF(helpright_file)
                     BGW_infomsg = LineInput(helpright_file)
-                    ' The type is the text before the first '>' and is compared with numbers. A
-                    ' line with no '>' makes Mid throw (length -1), and a non-numeric prefix fails
-                    ' the compare. Either way the outer Try ends the read at that line, and rows
-                    ' already built stay.
-                    Select Case Mid(BGW_infomsg, 1, InStr(BGW_infomsg, ">", CompareMethod.Text) - 1) 'work out message type
+                    ' The type is the number before the first '>'. A blank line, a line with no
+                    ' '>' or a non-numeric prefix gives 0, an unknown type, and the read goes on.
+                    Select Case Val(BGW_infomsg) 'work out message type
                         Case 1
                             BGW_TempForecolor = System.Drawing.Color.Orange
                             BGW_TempBackcolor = System.Drawing.Color.White

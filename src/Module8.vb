@@ -332,6 +332,7 @@ Module Module8
             End If
             pbg.Clear(Color.Transparent)
             pbg.DrawImage(pb_image, new_size, original_size, GraphicsUnit.Pixel)
+            pbg.Dispose()
             mybox.BackgroundImage = myimage
         Catch ex As Exception
 

@@ -344,7 +344,8 @@ Module Module9
                 Try
                     ' Does not wait for powercfg to exit; only the fixed 1 second pause after this
                     ' separates it from the delete.
-                    Process.Start(shell_script)
+                    Using started As Process = Process.Start(shell_script)
+                    End Using
                 Catch
                     tbdetails.Text = "Failed to run script" & vbNewLine & tbdetails.Text
                     tbdetails.Text = "Exiting ..." & vbNewLine & tbdetails.Text

@@ -42,6 +42,19 @@ Public Class ScanTests
     End Sub
 
     <Fact>
+    Public Sub LeadingPathVariableIsResolvedWhenTheRestHoldsAPercentSign()
+        f = NewDataFolder()
+        Dim folder = Path.Combine(NewFolder(), "A%B")
+        Directory.CreateDirectory(folder)
+        File.WriteAllText(Path.Combine(folder, "a.tmp"), "x")
+        Environment.SetEnvironmentVariable("AC2TESTS", Path.GetDirectoryName(folder))
+        WriteDatabase("AppName=APPS>ONE>CACHE>", "C-ForR=F", "GetFromReg=N", "FBuiltIn=Empty", "FPath1=%AC2TESTS%\A%B", "FileName=*.tmp", "IncSub=N")
+        f.CLB_for_cleaning.Items.Add("APPS>ONE>CACHE>", True)
+        f.run_clean()
+        Assert.Empty(Directory.GetFiles(folder))
+    End Sub
+
+    <Fact>
     Public Sub StopEndsTheRunAfterTheCurrentArea()
         TwoAreas()
         f.CLB_for_cleaning.SetItemChecked(1, True)

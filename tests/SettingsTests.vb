@@ -53,6 +53,33 @@ Public Class SettingsTests
     End Sub
 
     <Fact>
+    Public Sub SwitchingTypeSavesTheTypedItemAndItsTickFollowsTheList()
+        Dim f = NewDataFolder()
+        build_font()
+        build_graphic_bmps()
+        f.Show()
+        build_userown_page(f.Panel_Start_Right)
+        Dim page = f.Panel_Start_Right.Controls("userown_locations")
+        CallPrivate(page.Controls("btnAdd"), "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0))
+        Dim fields = page.Controls("AddRemovePanel")
+        CType(fields.Controls("rad1"), RadioButton).Checked = True
+        fields.Controls("txt1").Text = "/tmp/logs"
+        fields.Controls("txt2").Text = "*.log"
+        ' Either radio's handler may ask first; a second question means the first saved nothing.
+        Dim answering = AnswerMessageBox(DialogResult.Yes, 2)
+        CType(fields.Controls("rad2"), RadioButton).Checked = True
+        Assert.Equal({"DATA>File>/tmp/logs>*.log>"}, f.CLB_userown.Items.Cast(Of String)())
+        ' Unticking the selected row, as a second click or the space key does, is stored.
+        CallPrivate(page.Controls("btnAllF"), "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0))
+        Dim rows = CType(page.Controls("clb"), CheckedListBox)
+        rows.SelectedIndex = 0
+        rows.SetItemChecked(0, False)
+        Assert.False(f.CLB_userown.GetItemChecked(0))
+        answering.Stop()
+        f.Dispose()
+    End Sub
+
+    <Fact>
     Public Sub RemovingOneOfTwoItemsInTheSameFolderRemovesThatOne()
         Dim f = NewDataFolder()
         f.CLB_userown.Items.AddRange({"DATA>File>/tmp/x>ab.log>", "DATA>File>/tmp/x>b.log>"})

@@ -65,17 +65,19 @@ Public Module TestData
 End Module
 
 Public Module MessageBoxes
-    ''' <summary>Answers the next message box the program shows, as a user would.</summary>
-    Public Sub AnswerMessageBox(answer As DialogResult)
+    ''' <summary>Answers the next message boxes the program shows, one unless told more, as a user would.</summary>
+    Public Function AnswerMessageBox(answer As DialogResult, Optional times As Integer = 1) As Timer
         Dim t As New Timer With {.Interval = 200}
         AddHandler t.Tick, Sub()
                                For Each box In Application.OpenForms.Cast(Of Form)().Where(Function(x) x.Modal).ToList()
                                    box.DialogResult = answer
-                                   t.Stop()
+                                   times -= 1
+                                   If times = 0 Then t.Stop()
                                Next
                            End Sub
         t.Start()
-    End Sub
+        Return t
+    End Function
 End Module
 
 Public Module StandIn
