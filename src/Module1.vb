@@ -1658,7 +1658,11 @@ Module Module1
         Dim response = MsgBox("Do You Want To Create A System Restore Point.", vbYesNo + vbQuestion)
         If response = vbYes Then
             Dim ovaultRestore
-            ovaultRestore = GetObject("winmgmts:\\.\root\default:Systemrestore")
+            Try
+                ovaultRestore = GetObject("winmgmts:\\.\root\default:Systemrestore")
+            Catch ex As Exception
+                GoTo crpnotonwinxp
+            End Try
             ' If GetObject returns Nothing, the routine ends silently without offering the script.
             If Not (ovaultRestore Is Nothing) Then
                 Try
