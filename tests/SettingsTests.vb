@@ -8,6 +8,17 @@ Public Class SettingsTests
         Return p
     End Function
 
+    ''' <summary>Opens the User Own Items page and its add fields, as a click on ADD NEW does.</summary>
+    Private Function OpenAddFields(f As Form1) As Control
+        build_font()
+        build_graphic_bmps()
+        f.Show()
+        build_userown_page(f.Panel_Start_Right)
+        Dim page = f.Panel_Start_Right.Controls("userown_locations")
+        CallPrivate(page.Controls("btnAdd"), "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0))
+        Return page.Controls("AddRemovePanel")
+    End Function
+
     Private Sub CallModule4(name As String, sender As Control)
         GetType(Form1).Assembly.GetType("Atomic_Cleaner_2.Module4").GetMethod(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).Invoke(Nothing, {sender, Nothing})
     End Sub
@@ -30,13 +41,7 @@ Public Class SettingsTests
     <Fact>
     Public Sub AddRefusesAnEmptyFieldAndKeepsAFileItemAcrossARestart()
         Dim f = NewDataFolder()
-        build_font()
-        build_graphic_bmps()
-        f.Show()
-        build_userown_page(f.Panel_Start_Right)
-        Dim page = f.Panel_Start_Right.Controls("userown_locations")
-        CallPrivate(page.Controls("btnAdd"), "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0))
-        Dim fields = page.Controls("AddRemovePanel")
+        Dim fields = OpenAddFields(f)
         fields.Controls("txt1").Text = "/tmp/logs"
         CType(fields.Controls("btn1"), Button).PerformClick()
         Assert.Equal(Drawing.Color.Red, fields.Controls("lbl2").ForeColor)
@@ -55,13 +60,7 @@ Public Class SettingsTests
     <Fact>
     Public Sub SwitchingTypeSavesTheTypedItemAndItsTickFollowsTheList()
         Dim f = NewDataFolder()
-        build_font()
-        build_graphic_bmps()
-        f.Show()
-        build_userown_page(f.Panel_Start_Right)
-        Dim page = f.Panel_Start_Right.Controls("userown_locations")
-        CallPrivate(page.Controls("btnAdd"), "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0))
-        Dim fields = page.Controls("AddRemovePanel")
+        Dim fields = OpenAddFields(f)
         CType(fields.Controls("rad1"), RadioButton).Checked = True
         fields.Controls("txt1").Text = "/tmp/logs"
         fields.Controls("txt2").Text = "*.log"
@@ -70,6 +69,7 @@ Public Class SettingsTests
         CType(fields.Controls("rad2"), RadioButton).Checked = True
         Assert.Equal({"DATA>File>/tmp/logs>*.log>"}, f.CLB_userown.Items.Cast(Of String)())
         ' Unticking the selected row, as a second click or the space key does, is stored.
+        Dim page = fields.Parent
         CallPrivate(page.Controls("btnAllF"), "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 0, 0, 0))
         Dim rows = CType(page.Controls("clb"), CheckedListBox)
         rows.SelectedIndex = 0
