@@ -1,7 +1,7 @@
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
-#Region "  Drag Form  "
+#Region "  Button Hover  "
     Private Sub pb_btn1_MouseLeave(sender As Object, e As EventArgs) Handles pb_btn1.MouseLeave
         pb_btn1.BackgroundImage = My.Resources.okay
     End Sub

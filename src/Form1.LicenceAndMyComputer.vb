@@ -5,8 +5,6 @@ Imports System.Drawing.Drawing2D
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
-    'Required by the Windows Form Designer
-
     Public Sub LblLicence_Click(sender As Object, e As EventArgs) Handles LblLicence.Click
         ' When the settings icon still shows "settings", the settings menu is built first and the
         ' icon then becomes a back button, so a later click does not rebuild the menu.

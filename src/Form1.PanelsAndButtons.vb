@@ -172,7 +172,7 @@ Partial Public Class Form1
         End With
     End Sub
 
-    Private Sub Panel_Clean_Settings1_Resize(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Panel_Start_left.Resize
+    Private Sub Panel_Start_left_Resize(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Panel_Start_left.Resize
         Dim i As Integer
         Dim left_start As Integer
         left_start = Panel_Start_left.Width
@@ -211,7 +211,7 @@ Partial Public Class Form1
         Panel_Start_left.ResumeLayout()
         Panel_Start_left.AutoScroll = True
     End Sub
-    Private Sub Panel_Clean_Settings2_Resize(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Panel_Start_Right.Resize
+    Private Sub Panel_Start_Right_Resize(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Panel_Start_Right.Resize
         Dim i As Integer
         Dim left_start As Integer
         left_start = Panel_Start_Right.Width

@@ -130,7 +130,7 @@ Public Class Form6
     ''' SelectedPath is reset before and after the dialog. A cancelled dialog therefore adds an
     ''' empty entry, and the scan skips empty entries.
     ''' </summary>
-    Private Sub Button2_Click(sender As Object, e As EventArgs) Handles pnl1_Button2.Click
+    Private Sub pnl1_Button2_Click(sender As Object, e As EventArgs) Handles pnl1_Button2.Click
         With FolderBrowserDialog1
             .SelectedPath = ""
             .ShowDialog()
