@@ -48,7 +48,7 @@ Partial Public Class Form1
             Case -3
                 Me.Text = Application.ProductName & " Loading Background Search Data. Please Wait..."
             Case Else
-                Me.Text = Application.ProductName & " Checking For Programs " & CStr(e.ProgressPercentage) & " % "
+                Me.Text = Application.ProductName & " Checking For Programs " & e.ProgressPercentage & " % "
         End Select
         Me.Refresh()
     End Sub
@@ -75,7 +75,7 @@ Partial Public Class Form1
                 End If
             Loop
             FileClose(track_file_ptr10)
-            BGW_infomsg = CStr(known_listcount) & " New Menu Item[s] Available On Next Run Of Program. "
+            BGW_infomsg = known_listcount & " New Menu Item[s] Available On Next Run Of Program. "
 
             ' update the line at top of screen about information this will update each time the program is checking for programs this is to show how far along the check for programs is. 
             ' this will tell the user each time the program is checked for programs how many new  items have been added to the menu

@@ -40,10 +40,9 @@ Partial Public Class Form1
                 If TypeOf (Panel_Start_Right.Controls.Item(i)) Is Panel Then
                     If Panel_Start_Right.Controls.Item(i).Name = "userown_locations" Then
                         With CType(Panel_Start_Right.Controls.Item(i), Panel)
-                            For x = 0 To CType(Panel_Start_Right.Controls.Item(i), Panel).Controls.Count - 1
-                                If CType(Panel_Start_Right.Controls.Item(i), Panel).Controls.Item(x).Name = "btnAllF" Then
-                                    Dim temppictureBOX As PictureBox = CType(CType(Panel_Start_Right.Controls.Item(i), Panel).Controls.Item(x), PictureBox)
-                                    new_item_added_move_away(temppictureBOX)
+                            For x = 0 To .Controls.Count - 1
+                                If .Controls.Item(x).Name = "btnAllF" Then
+                                    new_item_added_move_away(.Controls.Item(x))
                                 End If
                             Next
                         End With

@@ -383,7 +383,7 @@ Partial Public Class Form1
                 If BGW_cancelRun Then Exit Sub
                 If CInt(i * 100 / blocks.Count) <> CInt((i - 1) * 100 / blocks.Count) Then BackgroundWorker1.ReportProgress(i * 100 / blocks.Count)
             Else
-                Me.Text = Application.ProductName & " Checking For Programs " & CStr(CInt(i * 100 / blocks.Count)) & " % "
+                Me.Text = Application.ProductName & " Checking For Programs " & CInt(i * 100 / blocks.Count) & " % "
             End If
             location = CFP_find_location(blocks(i))
             If location <> "" And Not CFP_myApps.Contains(Mid(blocks(i)(0), 9)) Then

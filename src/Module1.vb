@@ -250,25 +250,21 @@ Module Module1
             ' Tag 0 marks an unselected button and 1 the selected one. A selected button keeps its
             ' selected look on hover and on leave.
             If .Tag = 0 Then
-                With CType(sender, Label)
-                    Try
-                        .Image = acdb_graphic_bmp_hover
-                        .ForeColor = acdb_graphics_forecolor_hover
-                    Catch ex As Exception
-                        .BackColor = acdb_graphics_backcolor_hover
-                        .ForeColor = acdb_graphics_forecolor_hover
-                    End Try
-                End With
+                Try
+                    .Image = acdb_graphic_bmp_hover
+                    .ForeColor = acdb_graphics_forecolor_hover
+                Catch ex As Exception
+                    .BackColor = acdb_graphics_backcolor_hover
+                    .ForeColor = acdb_graphics_forecolor_hover
+                End Try
             Else
-                With CType(sender, Label)
-                    Try
-                        .Image = acdb_graphic_bmp_selected
-                        .ForeColor = acdb_graphics_forecolor_selected
-                    Catch ex As Exception
-                        .BackColor = acdb_graphics_backcolor_selected
-                        .ForeColor = acdb_graphics_forecolor_selected
-                    End Try
-                End With
+                Try
+                    .Image = acdb_graphic_bmp_selected
+                    .ForeColor = acdb_graphics_forecolor_selected
+                Catch ex As Exception
+                    .BackColor = acdb_graphics_backcolor_selected
+                    .ForeColor = acdb_graphics_forecolor_selected
+                End Try
             End If
         End With
     End Sub
@@ -277,25 +273,21 @@ Module Module1
     Public Sub menuitem_mouseleave(ByVal sender As Object, ByVal e As EventArgs)
         With CType(sender, Label)
             If .Tag = 0 Then
-                With CType(sender, Label)
-                    Try
-                        .Image = acdb_graphic_bmp_normal
-                        .ForeColor = acdb_graphics_forecolor_normal
-                    Catch ex As Exception
-                        .BackColor = acdb_graphics_backcolor_normal
-                        .ForeColor = acdb_graphics_forecolor_normal
-                    End Try
-                End With
+                Try
+                    .Image = acdb_graphic_bmp_normal
+                    .ForeColor = acdb_graphics_forecolor_normal
+                Catch ex As Exception
+                    .BackColor = acdb_graphics_backcolor_normal
+                    .ForeColor = acdb_graphics_forecolor_normal
+                End Try
             Else
-                With CType(sender, Label)
-                    Try
-                        .Image = acdb_graphic_bmp_selected
-                        .ForeColor = acdb_graphics_forecolor_selected
-                    Catch ex As Exception
-                        .BackColor = acdb_graphics_backcolor_selected
-                        .ForeColor = acdb_graphics_forecolor_selected
-                    End Try
-                End With
+                Try
+                    .Image = acdb_graphic_bmp_selected
+                    .ForeColor = acdb_graphics_forecolor_selected
+                Catch ex As Exception
+                    .BackColor = acdb_graphics_backcolor_selected
+                    .ForeColor = acdb_graphics_forecolor_selected
+                End Try
             End If
         End With
     End Sub

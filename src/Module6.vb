@@ -981,8 +981,8 @@ Module Module6
             End Try
             FileClose(upgdetails)
             ' will run backwards for newest
-            For Uwm_int = CInt(Upgrade_Array_PosAt) To 0 Step -1
-                BGW_infomsg = AC_Upgrades(CInt(Uwm_int))
+            For Uwm_int = Upgrade_Array_PosAt To 0 Step -1
+                BGW_infomsg = AC_Upgrades(Uwm_int)
                 Select Case Mid(BGW_infomsg, 1, InStr(BGW_infomsg, ">", CompareMethod.Text) - 1) 'work out message type
                     Case 1
                         BGW_TempForecolor = System.Drawing.Color.Orange
@@ -1080,8 +1080,8 @@ Module Module6
             End While
             FileClose(upgdetails)
             ' will run backwards for newest
-            For Uwm_int = CInt(Upgrade_Array_PosAt) To 0 Step -1
-                BGW_infomsg = AC_Upgrades(CInt(Uwm_int))
+            For Uwm_int = Upgrade_Array_PosAt To 0 Step -1
+                BGW_infomsg = AC_Upgrades(Uwm_int)
                 Select Case Mid(BGW_infomsg, 1, InStr(BGW_infomsg, ">", CompareMethod.Text) - 1) 'work out message type
                     Case 1
                         BGW_TempForecolor = System.Drawing.Color.Orange

@@ -83,7 +83,7 @@ Module Module8
                     Dim flag As Boolean = False
                     ' Folder entries are matched case-insensitively, so one folder appears once
                     ' however many tools it holds.
-                    For mathcer_count = 0 To CInt(protoolsmenuitems.Count - 1)
+                    For mathcer_count = 0 To protoolsmenuitems.Count - 1
                         If UCase(protoolsmenuitems(mathcer_count)) = UCase(line) Then
                             flag = True
                         End If
@@ -111,7 +111,7 @@ Module Module8
                     ' Tag.
                     If Mid(line, Len(current_level_name) + 1, 1) = "|" Then
                         Dim flag As Boolean = False
-                        For mathcer_count = 0 To CInt(protoolsmenuitems.Count - 1)
+                        For mathcer_count = 0 To protoolsmenuitems.Count - 1
                             ' Unlike folders, tool lines are compared exactly and
                             ' case-sensitively.
                             If protoolsmenuitems(mathcer_count) = line Then flag = True
