@@ -131,8 +131,8 @@ Partial Public Class Form1
 
         ' Read from the "\loaded" subkey with "False" as the default. The value is compared as a
         ' Boolean, so stored "True" or "False" text decides.
-        Dim aU As Object = My.Computer.Registry.GetValue(acdb_registry_path & "\loaded", "autoupdate", "False")
-        If aU = True Then
+        Dim autoupdate As Object = My.Computer.Registry.GetValue(acdb_registry_path & "\loaded", "autoupdate", "False")
+        If autoupdate = True Then
 
             Form7.Close()
 

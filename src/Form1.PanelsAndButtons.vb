@@ -344,15 +344,15 @@ Partial Public Class Form1
 
     Private Sub PictureBox_Analyse_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PictureBox_Analyse.MouseDown
         Dim i As Integer
-        Dim twsc As String
-        twsc = My.Computer.Registry.GetValue(acdb_registry_path, "Check Unselected Areas", "Checked")
+        Dim check_unselected_areas As String
+        check_unselected_areas = My.Computer.Registry.GetValue(acdb_registry_path, "Check Unselected Areas", "Checked")
         CLB_for_cleaning.Items.Clear()
         ' Unchecked areas are copied only when "Check Unselected Areas" is "Checked" (a missing
         ' value reads as "Checked"), and they are added unchecked. Checked areas are always copied
         ' and stay checked.
         For i = 0 To CLB_MenuItems.Items.Count - 1
             If CLB_MenuItems.GetItemChecked(i) = False Then
-                If twsc = "Checked" Then CLB_for_cleaning.Items.Add(CLB_MenuItems.Items.Item(i))
+                If check_unselected_areas = "Checked" Then CLB_for_cleaning.Items.Add(CLB_MenuItems.Items.Item(i))
             Else
                 CLB_for_cleaning.Items.Add(CLB_MenuItems.Items.Item(i))
                 If CLB_MenuItems.GetItemChecked(i) = True Then CLB_for_cleaning.SetItemChecked(CLB_for_cleaning.Items.Count - 1, True)
@@ -408,14 +408,14 @@ Partial Public Class Form1
 
     Private Sub PictureBox_Clean_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles PictureBox_Clean.MouseDown
         Dim i As Integer
-        Dim twsc As String
-        twsc = My.Computer.Registry.GetValue(acdb_registry_path, "Check Unselected Areas", "Checked")
+        Dim check_unselected_areas As String
+        check_unselected_areas = My.Computer.Registry.GetValue(acdb_registry_path, "Check Unselected Areas", "Checked")
         CLB_for_cleaning.Items.Clear()
         ' This builds the same list as the Analyse handler, so a change to one should be made in
         ' both.
         For i = 0 To CLB_MenuItems.Items.Count - 1
             If CLB_MenuItems.GetItemChecked(i) = False Then
-                If twsc = "Checked" Then CLB_for_cleaning.Items.Add(CLB_MenuItems.Items.Item(i))
+                If check_unselected_areas = "Checked" Then CLB_for_cleaning.Items.Add(CLB_MenuItems.Items.Item(i))
             Else
                 CLB_for_cleaning.Items.Add(CLB_MenuItems.Items.Item(i))
                 If CLB_MenuItems.GetItemChecked(i) = True Then CLB_for_cleaning.SetItemChecked(CLB_for_cleaning.Items.Count - 1, True)
@@ -489,11 +489,11 @@ ably:
         ' cannot be deleted is skipped. When the folder does not exist it is created, so it always
         ' exists before analyse() runs.
         If My.Computer.FileSystem.DirectoryExists(my_vault) = True Then 'On The fly empty function
-            Dim tde As Collections.ObjectModel.ReadOnlyCollection(Of String) = My.Computer.FileSystem.GetFiles(my_vault)
+            Dim vault_files As Collections.ObjectModel.ReadOnlyCollection(Of String) = My.Computer.FileSystem.GetFiles(my_vault)
             Dim i As Integer
-            For i = 0 To tde.Count - 1
+            For i = 0 To vault_files.Count - 1
                 Try
-                    My.Computer.FileSystem.DeleteFile(tde.Item(i))
+                    My.Computer.FileSystem.DeleteFile(vault_files.Item(i))
                 Catch ex As Exception
                 End Try
             Next
