@@ -107,9 +107,9 @@ Partial Public Class Form1
     ''' that "#" is shifted down by 50 plus the key length. For example, with a key length of 3,
     ''' code 120 becomes 67.
     ''' </summary>
-    Private Sub run_decrytor(ByVal key As String)
+    Private Sub run_decryptor(ByVal key As String)
 
-        DecrytorRunOK = True
+        DecryptorRunOK = True
 
         With LB_decryptor
             Dim i As Integer
@@ -161,8 +161,8 @@ skip:
                 Next i
             Catch ex As Exception
                 ' A failure stops decoding of the remaining items, while items already decoded
-                ' stay replaced. Callers can check DecrytorRunOK.
-                DecrytorRunOK = False
+                ' stay replaced. Callers can check DecryptorRunOK.
+                DecryptorRunOK = False
                 Call write_error("run_decryptor", .Items(0), "", Err.Description)
             End Try
         End With

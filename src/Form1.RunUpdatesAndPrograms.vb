@@ -64,9 +64,9 @@ Partial Public Class Form1
                         If block(0) = "AppName=" & CLB_for_cleaning.Items(i) And Not stop_search Then
                             LB_decryptor.Items.Clear()
                             LB_decryptor.Items.AddRange(block.ToArray())
-                            run_decrytor(acdb_key)
+                            run_decryptor(acdb_key)
                             ' A script is written, and run by Clean, only for a ticked area.
-                            If DecrytorRunOK And (counter_seleceted_for_clean Or Not LB_decryptor.Items.Contains("runscript=Y")) Then clean_analyse_selector()
+                            If DecryptorRunOK And (counter_seleceted_for_clean Or Not LB_decryptor.Items.Contains("runscript=Y")) Then clean_analyse_selector()
                         End If
                     Next
                 End If
@@ -312,7 +312,7 @@ Partial Public Class Form1
         Dim regpath As String = ""
         LB_decryptor.Items.Clear()
         LB_decryptor.Items.AddRange(block.ToArray())
-        run_decrytor(acdb_key)
+        run_decryptor(acdb_key)
         For i = 0 To LB_decryptor.Items.Count - 1
             If UCase(LB_decryptor.Items(i)) = "RUNSCRIPT=Y" Then Return "|"
             If UCase(Mid(LB_decryptor.Items(i), 1, 10)) = "C-REGPATH=" Then regpath = Mid(LB_decryptor.Items(i), 11)

@@ -28,7 +28,7 @@ Partial Public Class Form1
     Private run_finished_infomsg(7)
     Private find_random_folder As Boolean = False
     Private FR_possible_folders(0) As String
-    Private DecrytorRunOK As Boolean
+    Private DecryptorRunOK As Boolean
     Private checked_paths(0) As String
     Private RunACfinishMsgResult As String
     Private RunACfinishMsgList As String

@@ -1705,7 +1705,7 @@ crpnotonwinxp:
     ''' recomputes them after trimming the version folder.
     ''' </summary>
     Public acappdatapath As String = Application.LocalUserAppDataPath
-    Public AC_form1_decyptor As Boolean = False
+    Public AC_form1_decryptor As Boolean = False
     Public AC_CFP_decryptor As Boolean = False
     Public AC_form1_programpaths As Boolean = False
     Public AC_CFP_programpaths As Boolean = False
@@ -1750,7 +1750,7 @@ crpnotonwinxp:
     Public acdb_restorePoint_scriptfile As String = acappdatapath & "\ac3 RestorePoint.vbs"
     '
     Public acdb_registry_path As String = "HKEY_CURRENT_USER\Software\LannoVan\Atomic Cleaner"
-    ' Only its length matters: run_decrytor shifts each character of the database by 50 plus it.
+    ' Only its length matters: run_decryptor shifts each character of the database by 50 plus it.
     Public Const acdb_key As String = "ac3"
     Public acdb_graphics_settings_label_backcolor As Color = Color.WhiteSmoke
     ''' <summary>

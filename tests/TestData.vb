@@ -19,7 +19,7 @@ Public Module TestData
         Return folder
     End Function
 
-    ''' <summary>Writes ACDB.cdb: "AppName=" lines as they are, the others encoded for run_decrytor.</summary>
+    ''' <summary>Writes ACDB.cdb: "AppName=" lines as they are, the others encoded for run_decryptor.</summary>
     Public Sub WriteDatabase(ParamArray lines() As String)
         Dim text As New Text.StringBuilder
         For Each line In lines
