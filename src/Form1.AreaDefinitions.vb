@@ -2,7 +2,6 @@ Imports System.IO
 Imports Microsoft.Win32
 
 Partial Public Class Form1
-    Inherits System.Windows.Forms.Form
 
     Private Sub userownitems()
 

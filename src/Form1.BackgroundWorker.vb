@@ -1,7 +1,6 @@
 Imports System.IO
 
 Partial Public Class Form1
-    Inherits System.Windows.Forms.Form
 
     ''' <summary>
     ''' Opening the file for Output truncates it to zero length, so a temp file that cannot be

@@ -1,5 +1,4 @@
 Partial Public Class Form1
-    Inherits System.Windows.Forms.Form
 
 #Region "  Button Hover  "
     Private Sub pb_btn1_MouseLeave(sender As Object, e As EventArgs) Handles pb_btn1.MouseLeave

@@ -1,5 +1,4 @@
 Partial Public Class Form1
-    Inherits System.Windows.Forms.Form
 
     ''' <summary>
     ''' my_pathname must end with a backslash, since the pattern is appended to it directly.

@@ -3,7 +3,6 @@ Imports System.Drawing.Imaging
 Imports System.Drawing.Drawing2D
 
 Partial Public Class Form1
-    Inherits System.Windows.Forms.Form
 
     Public Sub LblLicence_Click(sender As Object, e As EventArgs) Handles LblLicence.Click
         ' When the settings icon still shows "settings", the settings menu is built first and the

@@ -1,5 +1,4 @@
 Partial Public Class Form1
-    Inherits System.Windows.Forms.Form
 
     ''' <summary>
     ''' Runs when the main window closes. It may cancel the close, then saves the menu and user own

@@ -1,5 +1,4 @@
 Partial Public Class Form1
-    Inherits System.Windows.Forms.Form
 
     Private Sub Panel_Start_Resize(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Panel_Start.Resize
         With Panel_Start_left

@@ -1,5 +1,4 @@
 Partial Public Class Form1
-    Inherits System.Windows.Forms.Form
 
     ''' <summary>
     ''' The rest of start-up, once Form1_Load has run: the update check while the splash is up,
