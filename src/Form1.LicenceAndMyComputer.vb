@@ -201,7 +201,7 @@ Partial Public Class Form1
                     BTNfreesize = BTNfreesize / 1024
                     BTNfreeunit = " TB"
                 End If
-                BTNdesc = BGW_myc_drives(I).DriveType.ToString & " {" & BGW_myc_drives(I).DriveFormat.ToString & "}    Size: " & Format(BTNtotalsize, "0") & BTNtotalunit & "    Free: " & Format(BTNfreesize, "0") & BTNfreeunit & "  "
+                BTNdesc = BGW_myc_drives(I).DriveType.ToString & " {" & BGW_myc_drives(I).DriveFormat & "}    Size: " & Format(BTNtotalsize, "0") & BTNtotalunit & "    Free: " & Format(BTNfreesize, "0") & BTNfreeunit & "  "
                 If FV = True Then
                     BTNdesc &= ControlChars.NewLine & "Click For More Details  "
                 Else

@@ -59,7 +59,7 @@ Public Class Form8
             ' Keys are looked up by the date 350 days before today, not by today's date.
             date_now = DateAdd(DateInterval.Day, -350, Now.Date())
         Catch ex As Exception
-            write_error("timer", "form8", "unable to extract date", ex.Message.ToString)
+            write_error("timer", "form8", "unable to extract date", ex.Message)
             MsgBox("An error occured. Unable to set licence")
             Me.Close()
             Exit Sub
@@ -104,7 +104,7 @@ Public Class Form8
                 End Try
             Next
         Catch ex As Exception
-            write_error("timer", "form8", "unable to extract code from file", ex.Message.ToString)
+            write_error("timer", "form8", "unable to extract code from file", ex.Message)
         End Try
         ' Reached when no line matches the date or the list can't be read.
         MsgBox("An error occured. Unable to set licence")

@@ -1246,7 +1246,7 @@ Module Module1
         Try
             acdb_font = New Font("corber", 12, FontStyle.Bold)
         Catch ex As Exception
-            Dim mystring As String = SystemFonts.StatusFont.Name.ToString
+            Dim mystring As String = SystemFonts.StatusFont.Name
             acdb_font = New Font(mystring, 12, FontStyle.Bold)
         End Try
         '

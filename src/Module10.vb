@@ -210,7 +210,7 @@ Module Module10
         AddHandler BannerMsg.MouseMove, AddressOf mycomputer_panel_mousemove
         AddHandler BannerMsg.MouseLeave, AddressOf mycomputer_panel_mouseleave
         With BannerPanel
-            .Name = BGW_myc_drives(driveno).Name.ToString
+            .Name = BGW_myc_drives(driveno).Name
             .BackColor = acdb_graphics_backcolor_normal
             .ForeColor = acdb_graphics_forecolor_normal
             .Top = CInt(Banner_top)

@@ -953,7 +953,7 @@ Module Module3
         ' item is compared as is against an upper-cased string, so only an upper-case panel name
         ' reaches general_settings. Any other name goes whole, spacer included, to
         ' settings_build_sub_menu.
-        If item = UCase(Application.ProductName.ToString & " settings>") Then
+        If item = UCase(Application.ProductName & " settings>") Then
             general_settings()
         Else
             settings_build_sub_menu(item)
